@@ -1,0 +1,65 @@
+Partial Class fmAPMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkInvNoPrintAmt0 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkInvTaxNo As System.Windows.Forms.CheckBox
+    Friend WithEvents txtNoInvPayType As System.Windows.Forms.TextBox
+    Friend WithEvents cmdNoInvPayType As System.Windows.Forms.Button
+    Friend WithEvents txtInvHeadSkip As System.Windows.Forms.TextBox
+    Friend WithEvents cmdInvHeadSkip As System.Windows.Forms.Button
+    Friend WithEvents txtInvAdjustIA As System.Windows.Forms.TextBox
+    Friend WithEvents cmdInvAdjustIA As System.Windows.Forms.Button
+    Friend WithEvents txtInvNoPrintS2 As System.Windows.Forms.TextBox
+    Friend WithEvents cmdInvNoPrintS2 As System.Windows.Forms.Button
+    Friend WithEvents txtInvNoPrintQty As System.Windows.Forms.TextBox
+    Friend WithEvents cmdInvNoPrintQty As System.Windows.Forms.Button
+    Friend WithEvents txtInvPrintPoint As System.Windows.Forms.TextBox
+    Friend WithEvents cmdInvPrintPoint As System.Windows.Forms.Button
+    Friend WithEvents txtInvPrintMark As System.Windows.Forms.TextBox
+    Friend WithEvents cmdInvPrintMark As System.Windows.Forms.Button
+    Friend WithEvents txtInvType As System.Windows.Forms.TextBox
+    Friend WithEvents cmdInvType As System.Windows.Forms.Button
+    Friend WithEvents chkBKPunchNoPrint As System.Windows.Forms.CheckBox
+    Friend WithEvents chkServiceNoAdjust As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCasherNeedCard As System.Windows.Forms.CheckBox
+    Friend WithEvents chkServiceNoCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents chkReadCardOnly As System.Windows.Forms.CheckBox
+    Friend WithEvents chkInputCustCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents txtMinAmtCust2 As System.Windows.Forms.TextBox
+    Friend WithEvents cmdMinAmtCust2 As System.Windows.Forms.Button
+    Friend WithEvents txtMinAmtCust As System.Windows.Forms.TextBox
+    Friend WithEvents cmdMinAmtCust As System.Windows.Forms.Button
+    Friend WithEvents txtClearOrderDOM As TextBox
+    Friend WithEvents cmdClearOrderDOM As Button
+    Friend WithEvents cmdAutoRefreshTime As Button
+    Friend WithEvents txtVIPDiscount As TextBox
+    Friend WithEvents cmdVIPDiscount As Button
+    Friend WithEvents txtMinAmtCalcService As TextBox
+    Friend WithEvents cmdMinAmtCalcService As Button
+    Friend WithEvents txtAP7CID As TextBox
+    Friend WithEvents txtOB_Printer As System.Windows.Forms.TextBox
+    Friend WithEvents cmdOB_Printer As System.Windows.Forms.Button
+    Friend WithEvents chkModPO As System.Windows.Forms.CheckBox
+    Friend WithEvents chkModVIP As System.Windows.Forms.CheckBox
+    Friend WithEvents txtWeightPort As TextBox
+    Friend WithEvents cmdWeightPort As Button
+    Friend WithEvents txtWeightType As TextBox
+    Friend WithEvents cmdWeightType As Button
+    Friend WithEvents cmdBK0208 As Button
+    Friend WithEvents txtAutoRefreshTime As TextBox
+    Friend WithEvents txtMenuNoteRow As TextBox
+    Friend WithEvents cmdMenuNoteRow As Button
+    Friend WithEvents chkPrintPackCopy As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdBakPath As System.Windows.Forms.Button
+    Friend WithEvents cmdDiscountRound As System.Windows.Forms.Button
+    Friend WithEvents cmdCustCheckType As System.Windows.Forms.Button
+    Friend WithEvents cmdCheckTblTime As System.Windows.Forms.Button
+    Friend WithEvents cmdCustApp As System.Windows.Forms.Button
+    Friend WithEvents cmdStoreViewRate As System.Windows.Forms.Button
+    Friend WithEvents cmdPOHead As System.Windows.Forms.Button
+    Friend WithEvents cmdAP7CID As System.Windows.Forms.Button
+    Friend WithEvents cmdWriteSlip As System.Windows.Forms.Button
+    Friend WithEvents cmdServiceRate As System.Windows.Forms.Button
+    Friend WithEvents txtBillPrinter As System.Windows.Forms.TextBox
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class fmAPMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdTKHost As System.Windows.Forms.Button
+    Friend WithEvents txtTKHost As System.Windows.Forms.TextBox
+    Friend WithEvents cmdReadInvSrv As System.Windows.Forms.Button
+    Friend WithEvents cmdUpdDB As System.Windows.Forms.Button
+    Friend WithEvents txtAP03TmpFmt As System.Windows.Forms.TextBox
+    Friend WithEvents cmdAP03TmpFmt As System.Windows.Forms.Button
+    Friend WithEvents txtMenuItemRow As System.Windows.Forms.TextBox
+    Friend WithEvents cmdMenuItemRow As System.Windows.Forms.Button
+    Friend WithEvents chkPrintOrderListAll As System.Windows.Forms.CheckBox
+    Friend WithEvents txtDirectType As System.Windows.Forms.TextBox
+    Friend WithEvents cmdDirectType As System.Windows.Forms.Button
+    Friend WithEvents chkTblHoldPrint As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdLoadAP As System.Windows.Forms.Button
+    Friend WithEvents chkCountItem As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintOrderOpenCode As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintKListTotal As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintKListWithAmt As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBKPunch As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNoBillCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLocalPOS02Mode As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNoCashCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLocalPrintCheckOFF As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCalcPromoType2 As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdToGoPrinter As System.Windows.Forms.Button
+    Friend WithEvents chkShowTableAmt As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUsePayExt As System.Windows.Forms.CheckBox
+    Friend WithEvents chkInvLoginCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintCheckDeductPay As System.Windows.Forms.CheckBox
+    Friend WithEvents txtFgTmpFontSize As System.Windows.Forms.TextBox
+    Friend WithEvents cmdFgTmpFontSize As System.Windows.Forms.Button
+    Friend WithEvents cmdCode_AreaPayType As System.Windows.Forms.Button
+    Friend WithEvents chkPrintOrderNoNeg As System.Windows.Forms.CheckBox
+    Friend WithEvents chkInvESetAmt As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintOrderSort As System.Windows.Forms.CheckBox
+    Friend WithEvents txtTKAPID As System.Windows.Forms.TextBox
+    Friend WithEvents cmdTKAPID As System.Windows.Forms.Button
+    Friend WithEvents chkPrintCheckHRemark As System.Windows.Forms.CheckBox
+    Friend WithEvents chkChangeMsgLF As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNoServType As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAP209MAX As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintCheckGroupND As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintCheckVipName As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShiftReportCashCount As System.Windows.Forms.CheckBox
+    Friend WithEvents txtCheckAlertAmt As System.Windows.Forms.TextBox
+    Friend WithEvents cmdCheckAlertAmt As System.Windows.Forms.Button
+    Friend WithEvents chkNoPreviewSR As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNoPreviewDR As System.Windows.Forms.CheckBox
+    Friend WithEvents chkInvE_NoList2 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPrintLabelOFF As System.Windows.Forms.CheckBox
+End Class
