@@ -9,7 +9,6 @@ Partial Public Class fmAP03
     ''' Within getWeightScale these constants serve as read lengths, retry counts and character
     ''' positions, so changing them changes how scale frames are read.
     ''' </summary>
-    Private Const FGTMP_ItemNote = 10
 
 
     ''' <summary>

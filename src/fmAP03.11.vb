@@ -1,7 +1,6 @@
 Partial Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Const FGTMP_ItemNote As Integer = 10 '#126:Note欄
 
     Private d As Integer
 

@@ -1,7 +1,6 @@
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Private Const FGTMP_ItemNote As Integer = 10   'FGTMP_ItemNote
 
     ''' <summary>
     ''' Loads a same-day pre-placed order, found by number, name, remark or phone, into the current

@@ -6,7 +6,6 @@ Imports System.IO.Ports
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Const FGTMP_ItemNote = 10
 
     Private Function HoldToPO(ByVal psShipDate As String, ByVal psOrderNo As String) As Boolean
         On Error GoTo ErrHand

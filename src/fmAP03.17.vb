@@ -1,7 +1,6 @@
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Const FGTMP_ItemNote = 10     'Note
     Private mvState As Integer
 
     ''' <summary>

@@ -6,7 +6,6 @@ Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
     '---- fgTmp col index
-    Const FGTMP_ItemNote = 10
 
     ''' <summary>
     ''' Swaps the selected unsent side-dish row in fgTmp for item psItemName of type piTypeNo,

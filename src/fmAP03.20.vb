@@ -4,7 +4,6 @@ Option Explicit On
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 	
-	Private Const C_ITEMPRICEOFF As Double = 0.01
 
     ''' <summary>
     ''' Adds a +49 line and a -49 coupon line, so the order total does not change. Both lines carry

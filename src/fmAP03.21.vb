@@ -7,7 +7,6 @@ Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
 	'for fgTmp
-	Private Const FGTMP_ItemNote As Integer = 10
 
 #Region "fgTemp"
     Private Sub AddFgTmp(ByVal puOrderItem As OrderItem, _

@@ -5,7 +5,6 @@ Partial Public Class fmAP03
     Inherits Form
 
 #Region "Order 設定欄位"
-    Const FGTMP_ItemNote As Integer = 10
 #End Region
 
     Private Sub CheckExtProcess(puRec As OCHECK)

@@ -4,7 +4,6 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Private Const FGTMP_ItemNote As Integer = 10
 
     Private Function IsExtPayType(ByVal psPayTypeDscp As String) As Boolean
         On Error GoTo PROC_ERR

@@ -8,7 +8,6 @@ Partial Public Class fmAP03
 
 #Region "Const"
 
-    Private Const FGTMP_ItemNote As Integer = 10
 
 #End Region
 

@@ -7,7 +7,6 @@ Imports C1.Win.C1FlexGrid
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
     '取代入單客人的AP03的畫面 ->  以HIQ為出發點 with AP03
-    Const FGTMP_ItemNote As Integer = 10
     Private Sub CalcAutoDiscount(ByVal piDiscRate As Integer)
         On Error GoTo ErrorHandler
         Dim lvOut As String = ""

@@ -2,7 +2,6 @@ Option Explicit On
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Private Const FGTMP_ItemNote As Integer = 10
 
     Private Sub cmdItemDiscount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdItemDiscount.Click
 

@@ -2,7 +2,6 @@ Option Explicit On
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Private Const FGTMP_ItemNote = 10, FGTMP_DelMark = 11
 
 #Region "招待商品"
     Private Sub sendItem_Free(ByVal piRow As Integer, ByVal piRNo As Integer)

@@ -10,7 +10,6 @@ Partial Public Class fmAP03
     ''' fgTmp column indices. Elsewhere column 3 is the label quantity, 7 the row type and 9 the
     ''' label department.
     ''' </summary>
-    Const FGTMP_ItemNote As Integer = 10
 
     Private Sub PrintLabel(ByVal piSeqNo As Integer)
         On Error GoTo ErrHand

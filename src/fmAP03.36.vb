@@ -8,7 +8,6 @@ Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
 
-    Private Const FGTMP_ItemNote As Integer = 10
 
 
     ''' <summary>

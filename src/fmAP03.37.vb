@@ -11,7 +11,6 @@ Partial Public Class fmAP03
     ''' <summary>
     ''' Column indexes in fgTmp. CheckOrderData also reads columns 1 and 3 to 9 by number.
     ''' </summary>
-    Const FGTMP_ItemNote = 10
 
     'OrderI
 

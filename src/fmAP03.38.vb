@@ -5,7 +5,6 @@ Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
     '11/26加上 const
-    Const FGTMP_ItemNote As Integer = 10
     Private f As Integer
 
     Private Sub cmdPayAmt6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPayAmt6.Click

@@ -5,7 +5,6 @@ Imports System.Data.SqlClient
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Private Const FGTMP_ItemNote As Integer = 10
 
     ''' <summary>
     ''' The form stays disabled while a card step runs and is re-enabled on every exit path,

@@ -4,7 +4,6 @@ Imports System.Data.SqlClient
 Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
-    Private Const FGTMP_ItemNote As Integer = 10
 
     Private Function TH_CalcCanDeduct(ByVal psCustNo As String) As Int32
         Dim rsTmp As FitsRS

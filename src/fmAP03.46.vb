@@ -6,7 +6,6 @@ Partial Public Class fmAP03
 
     Private miState As Integer
 
-    Const FGTMP_ItemNote As Integer = 10
 
     Function DRADAVEX_CanceCouponSend()
         On Error GoTo ErrorHandle

@@ -5,7 +5,6 @@ Partial Public Class fmAP03
     Inherits System.Windows.Forms.Form
 
     '定義明細暫存檔的Col編號
-    Private Const FGTMP_ItemNote As Integer = 10
 
     ''' <summary>
     ''' Books a negative check and order that offset a voided invoice, with an extra negative refund

@@ -1,0 +1,119 @@
+-- BK35MENU: menus, programs, users, groups and rights (goFC_IDMENU).
+-- Plain PostgreSQL, names unquoted so they fold to lower case as the code's SQL expects.
+-- RNo is generated here: fmLoadAP reloads these tables from text files without RNo.
+
+CREATE EXTENSION IF NOT EXISTS citext;
+
+CREATE TABLE id_apsys (
+    rno           serial PRIMARY KEY,
+    apid          varchar NOT NULL DEFAULT '',
+    apname        varchar NOT NULL DEFAULT '',
+    serverpath    varchar NOT NULL DEFAULT '',
+    clientpath    varchar NOT NULL DEFAULT '',
+    clientexepath varchar NOT NULL DEFAULT '',
+    adocntstr     varchar NOT NULL DEFAULT '',
+    dbpwd         varchar NOT NULL DEFAULT '',
+    dbserver      varchar NOT NULL DEFAULT '',
+    dbname        varchar NOT NULL DEFAULT '',
+    remark        varchar NOT NULL DEFAULT ''
+);
+
+CREATE TABLE id_menu (
+    rno         serial PRIMARY KEY,
+    apid        varchar NOT NULL DEFAULT '',
+    menuno      integer NOT NULL DEFAULT 0,
+    caption     varchar NOT NULL DEFAULT '',
+    remark      varchar NOT NULL DEFAULT ''
+);
+CREATE INDEX id_menu_apid_menuno ON id_menu (apid, menuno);
+
+CREATE TABLE id_menuitem (
+    rno         serial PRIMARY KEY,
+    apid        varchar NOT NULL DEFAULT '',
+    menuno      integer NOT NULL DEFAULT 0,
+    itemno      integer NOT NULL DEFAULT 0,
+    progid      varchar NOT NULL DEFAULT '',
+    remark      varchar NOT NULL DEFAULT ''
+);
+CREATE INDEX id_menuitem_apid_menuno_itemno ON id_menuitem (apid, menuno, itemno);
+
+CREATE TABLE id_prog (
+    rno         serial PRIMARY KEY,
+    apid        varchar NOT NULL DEFAULT '',
+    progid      varchar NOT NULL DEFAULT '',
+    progname    varchar NOT NULL DEFAULT '',
+    progtype    varchar NOT NULL DEFAULT '',
+    remark      varchar NOT NULL DEFAULT ''
+);
+CREATE INDEX id_prog_apid_progid ON id_prog (apid, progid);
+
+CREATE TABLE id_grp (
+    rno         serial PRIMARY KEY,
+    grpid       varchar NOT NULL DEFAULT '',
+    grpname     varchar NOT NULL DEFAULT '',
+    remark      varchar NOT NULL DEFAULT '',
+    filedate    timestamp,
+    upddate     timestamp
+);
+CREATE INDEX id_grp_grpid ON id_grp (grpid);
+
+-- UserPwd holds IDCryptB's form: upper-case hex SHA-256 of the UTF-8 text.
+-- PwdUpdDate and FreezeDate are text ('yyyy/MM/dd'): unfreezing sets FreezeDate to "".
+CREATE TABLE id_user (
+    rno         serial PRIMARY KEY,
+    grpid       varchar NOT NULL DEFAULT '',
+    userid      varchar NOT NULL DEFAULT '',
+    username    varchar NOT NULL DEFAULT '',
+    userpwd     varchar NOT NULL DEFAULT '',
+    loginws     varchar NOT NULL DEFAULT '',
+    pwdupddate  varchar(10) NOT NULL DEFAULT '',
+    freezedate  varchar(10) NOT NULL DEFAULT '',
+    remark      varchar NOT NULL DEFAULT ''
+);
+CREATE INDEX id_user_userid ON id_user (userid);
+
+-- ProgName is set on the right before Save (fmGroupRight), so the table keeps it too.
+CREATE TABLE id_right (
+    rno         serial PRIMARY KEY,
+    grpid       varchar NOT NULL DEFAULT '',
+    apid        varchar NOT NULL DEFAULT '',
+    progid      varchar NOT NULL DEFAULT '',
+    progname    varchar NOT NULL DEFAULT '',
+    rflag       varchar NOT NULL DEFAULT '',
+    aflag       varchar NOT NULL DEFAULT '',
+    dflag       varchar NOT NULL DEFAULT '',
+    uflag       varchar NOT NULL DEFAULT '',
+    qflag       varchar NOT NULL DEFAULT '',
+    pflag       varchar NOT NULL DEFAULT '',
+    cflag       varchar NOT NULL DEFAULT '',
+    remark      varchar NOT NULL DEFAULT ''
+);
+CREATE INDEX id_right_grpid_apid_progid ON id_right (grpid, apid, progid);
+
+-- Same columns as xxPARAM in BKSQL (ID_PROG_REV lives here).
+CREATE TABLE xxparam (
+    rno         serial PRIMARY KEY,
+    paramid     citext NOT NULL DEFAULT '',
+    paramname   varchar NOT NULL DEFAULT '',
+    paramvalue  varchar NOT NULL DEFAULT '',
+    remark      varchar NOT NULL DEFAULT '',
+    userid      varchar NOT NULL DEFAULT '',
+    filedate    timestamp,
+    upddate     timestamp
+);
+CREATE UNIQUE INDEX xxparam_paramid ON xxparam (paramid);
+
+-- fmLoadAP.vb checks for open orders on this connection; kept empty here.
+CREATE TABLE orderh (
+    rno         serial PRIMARY KEY,
+    orderpid    varchar NOT NULL DEFAULT '',
+    opdate      date
+);
+
+-- ---------------------------------------------------------------- seed rows
+INSERT INTO id_grp (grpid, grpname, filedate) VALUES ('ADMIN', '系統管理員', now());
+
+INSERT INTO id_user (grpid, userid, username, userpwd, pwdupddate) VALUES
+    ('ADMIN', 'ADMIN', '管理者',
+     upper(encode(sha256(convert_to('1234', 'UTF8')), 'hex')),
+     to_char(current_date, 'YYYY/MM/DD'));
