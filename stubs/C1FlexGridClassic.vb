@@ -462,7 +462,7 @@ Namespace C1.Win.C1FlexGrid.Classic
 #End Region
 
 #Region "Cell properties"
-        Private Function GetStyle(ByVal row As Integer, ByVal col As Integer, ByVal create As Boolean) As CellStyle
+        Private Function CellStyleAt(ByVal row As Integer, ByVal col As Integer, ByVal create As Boolean) As CellStyle
             Dim r As RowInfo = mRows(row)
             Dim s As CellStyle = Nothing
             If r.Styles IsNot Nothing AndAlso r.Styles.TryGetValue(col, s) Then Return s
@@ -496,13 +496,13 @@ Namespace C1.Win.C1FlexGrid.Classic
                         Next
                         Return sb.ToString()
                     Case CellPropertySettings.flexcpBackColor
-                        Dim s As CellStyle = GetStyle(row1, col1, False)
+                        Dim s As CellStyle = CellStyleAt(row1, col1, False)
                         Return If(s Is Nothing, Color.Empty, s.BackColor)
                     Case CellPropertySettings.flexcpForeColor
-                        Dim s As CellStyle = GetStyle(row1, col1, False)
+                        Dim s As CellStyle = CellStyleAt(row1, col1, False)
                         Return If(s Is Nothing, Color.Empty, s.ForeColor)
                     Case CellPropertySettings.flexcpAlignment
-                        Dim s As CellStyle = GetStyle(row1, col1, False)
+                        Dim s As CellStyle = CellStyleAt(row1, col1, False)
                         Return If(s Is Nothing, Nothing, s.Align)
                 End Select
                 Return Nothing
@@ -533,7 +533,7 @@ Namespace C1.Win.C1FlexGrid.Classic
                     Case Else
                         For r As Integer = row1 To row2
                             For c As Integer = col1 To col2
-                                Dim s As CellStyle = GetStyle(r, c, True)
+                                Dim s As CellStyle = CellStyleAt(r, c, True)
                                 Select Case setting
                                     Case CellPropertySettings.flexcpBackColor
                                         s.BackColor = If(value Is Nothing, Color.Empty, CType(value, Color))
@@ -558,14 +558,14 @@ Namespace C1.Win.C1FlexGrid.Classic
 
 #Region "Cursor and selection"
         ''' <summary>Moves the cursor (and collapses the selection to it), raising RowColChange and
-        ''' AfterRowColChange when it moved.</summary>
+        ''' AfterRowColChange when it moved (not while the designer initialises the grid).</summary>
         Private Sub MoveCursor(ByVal row As Integer, ByVal col As Integer)
             Dim oldRange As New CellRange(mRow, mCol, mRowSel, mColSel)
             Dim moved As Boolean = (row <> mRow OrElse col <> mCol)
             mRow = row : mCol = col
             mRowSel = row : mColSel = col
             Invalidate()
-            If moved Then
+            If moved AndAlso Not mInit Then
                 RaiseEvent RowColChange(Me, EventArgs.Empty)
                 RaiseEvent AfterRowColChange(Me, New RangeEventArgs(oldRange, New CellRange(mRow, mCol, mRowSel, mColSel)))
             End If
@@ -576,7 +576,6 @@ Namespace C1.Win.C1FlexGrid.Classic
             Dim r As Integer = mRow, c As Integer = mCol
             If r >= mRows.Count Then r = -1
             If c >= mCols.Count Then c = -1
-            If c < 0 AndAlso mCols.Count > mFixedCols Then c = mFixedCols
             If mRowSel >= mRows.Count Then mRowSel = r
             If mColSel >= mCols.Count Then mColSel = c
             If r <> mRow OrElse c <> mCol Then MoveCursor(r, c)
@@ -963,19 +962,17 @@ Namespace C1.Win.C1FlexGrid.Classic
             If col2 < col1 Then col2 = col1
             col1 = Math.Max(0, col1)
             col2 = Math.Min(mCols.Count - 1, col2)
-            Using g As Graphics = CreateGraphics()
-                For c As Integer = col1 To col2
-                    Dim w As Integer = 0
-                    For r As Integer = 0 To mRows.Count - 1
-                        If mRows(r).Hidden Then Continue For
-                        Dim s As String = CellText(r, c)
-                        If s.Length = 0 Then Continue For
-                        Dim sz As Size = TextRenderer.MeasureText(g, s, Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPrefix Or TextFormatFlags.SingleLine)
-                        If sz.Width > w Then w = sz.Width
-                    Next
-                    mCols(c).Width = w + 2 * CellPad + 4
+            For c As Integer = col1 To col2
+                Dim w As Integer = 0
+                For r As Integer = 0 To mRows.Count - 1
+                    If mRows(r).Hidden Then Continue For
+                    Dim s As String = CellText(r, c)
+                    If s.Length = 0 Then Continue For
+                    Dim sz As Size = TextRenderer.MeasureText(s, Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPrefix Or TextFormatFlags.SingleLine)
+                    If sz.Width > w Then w = sz.Width
                 Next
-            End Using
+                mCols(c).Width = w + 2 * CellPad + 4
+            Next
             Invalidate()
         End Sub
 
@@ -1245,7 +1242,7 @@ Namespace C1.Win.C1FlexGrid.Classic
 
         Private Sub DrawCell(ByVal g As Graphics, ByVal r As Integer, ByVal c As Integer, ByVal rc As Rectangle)
             Dim isFixed As Boolean = r < mFixedRows OrElse c < mFixedCols
-            Dim st As CellStyle = GetStyle(r, c, False)
+            Dim st As CellStyle = CellStyleAt(r, c, False)
             Dim back As Color, fore As Color
             If isFixed Then
                 back = mBackColorFixed
@@ -1635,7 +1632,7 @@ Namespace C1.Win.C1FlexGrid.Classic
                 End If
             End If
             Invalidate()
-            RaiseEvent AfterSort(Me, New SortColEventArgs(col))
+            RaiseEvent AfterSort(Me, New SortColEventArgs())
         End Sub
 
         Private Shared Function CompareValues(ByVal a As Object, ByVal b As Object) As Integer

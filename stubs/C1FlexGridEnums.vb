@@ -141,21 +141,9 @@ Namespace C1.Win.C1FlexGrid
         Public Property Cancel As Boolean
     End Class
 
-    ''' <summary>AfterSort: the column the rows were sorted on.</summary>
+    ''' <summary>AfterSort (the handlers read nothing from it).</summary>
     Public Class SortColEventArgs
         Inherits EventArgs
-
-        Private ReadOnly mCol As Integer
-
-        Public Sub New(ByVal col As Integer)
-            mCol = col
-        End Sub
-
-        Public ReadOnly Property Col As Integer
-            Get
-                Return mCol
-            End Get
-        End Property
     End Class
 
 End Namespace
