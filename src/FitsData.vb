@@ -34,12 +34,13 @@ Public Class FitsData
         Item(psName) = pvValue
     End Sub
 
-    Public Property RNo() As Integer
-        Set(ByVal value As Integer)
-            set_Item("RNo", value)
+    ''' <summary>The row's record number, 0 before AddNew; text, even empty, is taken as its number.</summary>
+    Public Property RNo() As Object
+        Set(ByVal value As Object)
+            set_Item("RNo", CInt(Val(value & "")))
         End Set
         Get
-            Return Val(get_Item("RNo"))
+            Return CInt(Val(get_Item("RNo") & ""))
         End Get
     End Property
 
