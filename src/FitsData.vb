@@ -122,4 +122,15 @@ ErrorHandler:
         If RNo = 0 Then Return AddNew(pCnt)
         Return Update(pCnt)
     End Function
+
+    ''' <summary>
+    ''' Writes the items named by pGrid's column names into row pnRow (-1: the grid's last row,
+    ''' the one AddRow just added). Columns without a name are left as they are.
+    ''' </summary>
+    Public Sub FillToGrid(ByVal pGrid As FitsGrid, ByVal pnRow As Integer)
+        If pnRow < 0 Then pnRow = pGrid.LastRow
+        For lnCol As Integer = 0 To pGrid.LastCol
+            If pGrid.ColumnName(lnCol) <> "" Then pGrid.Item(pnRow, lnCol) = get_Item(pGrid.ColumnName(lnCol))
+        Next
+    End Sub
 End Class
