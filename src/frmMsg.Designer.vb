@@ -54,7 +54,6 @@ Partial Class frmMsg
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(480, 270)
-        Me.ControlBox = False
         Me.Controls.Add(Me.cmdOK)
         Me.Controls.Add(Me.lblMsg)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
