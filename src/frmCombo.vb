@@ -127,7 +127,7 @@ ErrorHandler:
         msDscp = ""
         If fgCode.Cols > 1 Then msDscp = fgCode.Item(iRow, 1) & ""
         mbOK = True
-        Me.Hide()
+        Me.Close()
         Exit Sub
 ErrorHandler:
         ErrorProc("frmCombo.cmdOK_Click")
@@ -135,7 +135,7 @@ ErrorHandler:
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         mbOK = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub fgCode_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles fgCode.DoubleClick

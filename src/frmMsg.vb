@@ -41,11 +41,11 @@ ErrorHandler:
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         mnSeconds -= 1
-        If mnSeconds <= 0 Then Me.Hide()
+        If mnSeconds <= 0 Then Me.Close()
     End Sub
 End Class

@@ -85,12 +85,12 @@ ErrorHandler:
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         mbOK = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         mbOK = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Public Sub New()

@@ -158,7 +158,7 @@ L1:
         ' Column 0 gives the code and column 1 the description.
         PickCode = fgList.Item(liRow, 0)
         PickDscp = IIf(fgList.Cols > 1, fgList.Item(liRow, 1), "")
-        Me.Hide()
+        Me.Close()
 L0:
         Exit Sub
 L1:
@@ -169,7 +169,7 @@ L1:
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         PickCode = ""
         PickDscp = ""
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub fgList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles fgList.Click

@@ -40,11 +40,11 @@ ErrorHandler:
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         mbYes = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         mbYes = False
-        Me.Hide()
+        Me.Close()
     End Sub
 End Class
