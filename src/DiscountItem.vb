@@ -3,6 +3,7 @@
 ''' </summary>
 Public Class DiscountItem
     Public Property TypeNo As Integer
+    Public Property ItemId As String
     Public Property ItemName As String
     Public Property Qty As Decimal
     Public Property Amt As Decimal

@@ -63,6 +63,11 @@ ErrorHandler:
         Return False
     End Function
 
+    ''' <summary>A date as SQL text for the business database, as goFC.QuotDate; callers pass psFormat empty.</summary>
+    Public Function QuotDate(ByVal pvDate As Object, Optional ByVal psFormat As String = "") As String
+        Return goFC.QuotDate(pvDate)
+    End Function
+
     ''' <summary>
     ''' Opens the message store IDMSG.MDB in the work folder. False when it cannot be opened;
     ''' IDMsg then gives each key's own text.

@@ -266,7 +266,7 @@ GetNext:
                 ' number from the previous day, which is the last day of the prior month. A match
                 ' means the new period's numbers were likely never set. This only warns and does
                 ' not block.
-                If Day(gOPDate) = 1 Then '#227 check InvNo InvCode
+                If DateAndTime.Day(gOPDate) = 1 Then '#227 check InvNo InvCode
                     If Month(gOPDate) Mod 2 = 1 Then
                         Dim vOPDateB As Date
                         Dim vCode As String

@@ -264,7 +264,7 @@ ErrHandler:
                     AddOrderChange(miTypeNo, oldCaption)
                     chkChangeItem.Checked = False
                 Else
-                    AddOrderTmp(miTypeNo, oldCaption)
+                    AddOrderTmp(miTypeNo, oldCaption, "")
                 End If
         End Select
 SKIP0:

@@ -173,7 +173,7 @@ Partial Public Class fmAP03
                 lo_tks1 = ""
                 lo_tks2 = ""
                 If fmTK2.ShowFormTS(ls_sql, lo.ItemName, lo.Price, li_qty, lo_tks1, lo_tks2) = False Then Exit Sub
-                Dim ls_tkssCount As String = FitsDB.goFC.get_Param("TKSingleCount")
+                Dim ls_tkssCount As String = FitsDB.goFC.Param("TKSingleCount")
                 If ls_tkssCount = "Y" Then
                     ' Only the last five characters of each ticket number are read as the range
                     ' bounds. If the start is above the end, no row is added.
@@ -353,7 +353,7 @@ Partial Public Class fmAP03
             End If
             ' With AutoNoteItem on, notes are added as items of their own, so the note text is
             ' cleared from this line.
-            If FitsDB.goFC.get_Param("AutoNoteItem") = "Y" Then
+            If FitsDB.goFC.Param("AutoNoteItem") = "Y" Then
                 ProcAutoNoteItem(lo)
                 lo.ItemNote = ""
             End If

@@ -481,7 +481,7 @@ ErrHand:
         ' Printing is forced on for this save.
         chkPrintCheck.Checked = True
         cmdPrintCheck.Visible = False
-        If Not Me.SaveOrderCheck() Then
+        If Not Me.SaveOrderCheck(False) Then
         End If
 LastLine:
         On Error Resume Next

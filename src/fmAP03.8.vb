@@ -502,7 +502,7 @@ ErrorHandler:
             msPayTypeNo = Mid(msPayTypeNo, 1, iTmp - 1)
         End If
 
-        Call DispPayItem(msPayTypeNo)
+        Call DispPayItem(msPayTypeNo, "")
 
         pnlPayItem.Visible = True
         Exit Sub

@@ -1,18 +1,20 @@
 ''' <summary>
 ''' The program's message box: the text and an OK button. A number as the second argument
 ''' closes it by itself after that many seconds; otherwise the second argument is the title.
+''' ShowMsg is True when it was closed with OK (or by itself), False when the window was closed.
 ''' </summary>
 Public Class frmMsg
     Private mnSeconds As Integer = 0
+    Private mbOK As Boolean = False
 
-    Public Sub ShowMsg(ByVal psMsg As String, Optional ByVal pvTitle As Object = "", Optional ByVal pvBeep As Object = False)
+    Public Function ShowMsg(ByVal psMsg As String, Optional ByVal pvTitle As Object = "", Optional ByVal pvBeep As Object = False) As Boolean
         On Error GoTo ErrorHandler
         lblMsg.Font = New Font(lblMsg.Font.FontFamily, 14.25!)
         ShowIt(psMsg, pvTitle, pvBeep)
-        Exit Sub
+        Return mbOK
 ErrorHandler:
         ErrorSave("frmMsg.ShowMsg", psMsg)
-    End Sub
+    End Function
 
     ''' <summary>As ShowMsg, in a large font.</summary>
     Public Sub ShowMsgLF(ByVal psMsg As String, Optional ByVal pvTitle As Object = "", Optional ByVal pvBeep As Object = False)
@@ -34,6 +36,7 @@ ErrorHandler:
             Me.Text = pvTitle
         End If
         If CStr(pvBeep) = "True" Or CStr(pvBeep) = "Y" Then Beep()
+        mbOK = False
         Timer1.Enabled = mnSeconds > 0
         If Me.Visible Then Me.Hide()
         Me.ShowDialog()
@@ -41,11 +44,15 @@ ErrorHandler:
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+        mbOK = True
         Me.Close()
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         mnSeconds -= 1
-        If mnSeconds <= 0 Then Me.Close()
+        If mnSeconds <= 0 Then
+            mbOK = True
+            Me.Close()
+        End If
     End Sub
 End Class

@@ -290,8 +290,10 @@ ErrorHandler:
     ''' Prints the bill of check psCheckNo: the check (OCHECK), its table (ORDERH) and its lines
     ''' (ORDERI), with the shop header, totals, payments, psChangeMsg (cash and change) and the
     ''' slip remarks as the PrintCheck*/SlipRemark params ask. psTitle replaces the title.
+    ''' The query screen's reprint passes pvFlag False; the bill prints the same either way.
     ''' </summary>
-    Public Function PrintCheckS1(ByVal psPrinter As String, ByVal psCheckNo As String, Optional ByVal psTitle As String = "", Optional ByVal psChangeMsg As String = "") As Boolean
+    Public Function PrintCheckS1(ByVal psPrinter As String, ByVal psCheckNo As String, Optional ByVal pvFlag As Boolean = False, _
+                                 Optional ByVal psChangeMsg As String = "", Optional ByVal psTitle As String = "") As Boolean
         On Error GoTo ErrorHandler
         Dim vSQL As String
         Dim rs As FitsRS
