@@ -77,6 +77,7 @@ Public Module bmBK3
         loCI.DateTimeFormat.LongTimePattern = "HH:mm:ss"
         Thread.CurrentThread.CurrentCulture = loCI
         CultureInfo.DefaultThreadCurrentCulture = loCI
+        EndModalOnHide()
 
         gINIFile = App.Path & "\..\DAT\" & psINIFile
 

@@ -1220,4 +1220,34 @@ OpenFail:
 
 #End Region
 
+#Region "Dialogs under Mono"
+    Private moHookedForms As New HashSet(Of Form)
+
+    ''' <summary>
+    ''' Under Mono a modal dialog that ends with Me.Hide(), as most of the program's dialogs do,
+    ''' leaves the forms beneath it disabled. Called once at start, this makes such a Hide end
+    ''' the dialog as Windows does, with DialogResult Cancel, so the forms beneath work again.
+    ''' </summary>
+    Public Sub EndModalOnHide()
+        RemoveHandler Application.Idle, AddressOf HookOpenForms
+        AddHandler Application.Idle, AddressOf HookOpenForms
+    End Sub
+
+    Private Sub HookOpenForms(ByVal sender As Object, ByVal e As EventArgs)
+        For Each loForm As Form In Application.OpenForms
+            If moHookedForms.Add(loForm) Then
+                AddHandler loForm.VisibleChanged, AddressOf ModalFormHidden
+                AddHandler loForm.Disposed, Sub(s, a) moHookedForms.Remove(DirectCast(s, Form))
+            End If
+        Next
+    End Sub
+
+    Private Sub ModalFormHidden(ByVal sender As Object, ByVal e As EventArgs)
+        Dim loForm As Form = DirectCast(sender, Form)
+        If Not loForm.Visible AndAlso loForm.Modal AndAlso loForm.DialogResult = DialogResult.None Then
+            loForm.DialogResult = DialogResult.Cancel
+        End If
+    End Sub
+#End Region
+
 End Module

@@ -55,4 +55,5 @@ Partial Class fmPromo
     Friend WithEvents cmdUpdate As System.Windows.Forms.Button
     Friend WithEvents cmdQuery As System.Windows.Forms.Button
     Friend WithEvents cmdAddnew As System.Windows.Forms.Button
+    Friend WithEvents C1Splitter As New C1.Win.C1SplitContainer.C1SplitContainer
 End Class

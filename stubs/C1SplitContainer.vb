@@ -25,6 +25,12 @@ Namespace C1.Win.C1SplitContainer
 
         Private ReadOnly mPanels As New List(Of C1SplitterPanel)
 
+        ''' <summary>A new container holds its two panels, top and bottom.</summary>
+        Public Sub New()
+            Controls.Add(New C1SplitterPanel)
+            Controls.Add(New C1SplitterPanel)
+        End Sub
+
         ''' <summary>The panels, top first.</summary>
         Public ReadOnly Property Panels() As List(Of C1SplitterPanel)
             Get
