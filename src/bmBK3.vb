@@ -489,4 +489,23 @@ ErrorHandler:
         ErrorSave("SaveLocalData", psPath)
     End Function
 
+    ''' <summary>
+    ''' Loads the sale that TxnTmpFileSave kept in App.Path\TxnTmp_POSID.txt back into the order
+    ''' grid, so a re-issued invoice starts from the original lines. False when there is none.
+    ''' </summary>
+    Public Function TxnTmpFileLoad(ByVal pfgTmp As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic) As Boolean
+        On Error GoTo ErrorHandler
+        Dim lsFile As String = App.Path & "\TxnTmp_" & gPOSID & ".txt"
+        TxnTmpFileLoad = False
+        If Not FileExists(lsFile) Then
+            WriteLog("TxnTmpFileLoad:" & _T("找不到暫存檔:", "") & lsFile)
+            Exit Function
+        End If
+        pfgTmp.LoadGrid(lsFile, C1.Win.C1FlexGrid.FileFormatEnum.TextComma, C1.Win.C1FlexGrid.FileFlags.None, System.Text.Encoding.Default)
+        TxnTmpFileLoad = True
+        Exit Function
+ErrorHandler:
+        ErrorProc("TxnTmpFileLoad")
+    End Function
+
 End Module
