@@ -609,8 +609,8 @@ INSERT INTO menuitem (typeno, itemno, itemname, itemcode, price1) VALUES
 INSERT INTO tblarea (areano, areaname) VALUES (1, '大廳');
 
 INSERT INTO tblinfo (areano, tblno, tblname, tblseat, disptop, displeft, dispwidth, dispheight, filedate) VALUES
-    (1, 1, 'A1', 4, 20,  20, 100, 80, now()),
-    (1, 2, 'A2', 4, 20, 140, 100, 80, now()),
-    (1, 3, 'A3', 6, 20, 260, 100, 80, now());
+    (1, 1, 'A1', 4, 300,  300, 1500, 1200, now()),
+    (1, 2, 'A2', 4, 300, 2100, 1500, 1200, now()),
+    (1, 3, 'A3', 6, 300, 3900, 1500, 1200, now());
 
 INSERT INTO shift (shiftid, shiftname) VALUES ('1', '早班');
