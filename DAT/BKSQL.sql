@@ -589,7 +589,8 @@ CREATE TABLE xxaplog (
 -- The business date ('yyyy/MM/dd', as the start compares it) and the shop's code.
 INSERT INTO xxparam (paramid, paramname, paramvalue, filedate) VALUES
     ('OPDATE',  '營業日',   to_char(current_date, 'YYYY/MM/DD'), now()),
-    ('StoreID', '門市代號', 'S001', now());
+    ('StoreID', '門市代號', 'S001', now()),
+    ('BakPath', '備份路徑', '/var/tmp/velroren-bak', now());
 
 INSERT INTO xxcode (codetype, code, dscp, filedate) VALUES
     ('PayType', '1', '信用卡', now()),

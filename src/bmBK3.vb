@@ -463,19 +463,10 @@ ErrorHandler:
         SaveLocalData = False
         psMsg = ""
         Dim laTables() As String = {"MENUTYPE", "MENUITEM", "MENUNOTE", "TBLAREA", "TBLINFO", "KPORT", "SHIFT", "CUST", "xxCODE", "xxPARAM"}
-        Dim loNames As List(Of String)
         Dim loRS As FitsRS
         If DirExists(psPath) = False Then MakeDirPath(psPath)
         For Each lsTable As String In laTables
-            loNames = New List(Of String)
-            For Each lsCol As String In goFC.Columns(lsTable).Keys
-                Select Case UCase(lsCol)
-                    Case "RNO", "FILEDATE", "UPDDATE"
-                    Case Else
-                        loNames.Add(lsCol)
-                End Select
-            Next
-            vSQL = "SELECT " & String.Join(", ", loNames) & " FROM " & lsTable
+            vSQL = SelectForText(lsTable)
             loRS = goFC.Execute(vSQL)
             If loRS.WriteToFile(AddBackslash(psPath) & lsTable & ".TXT", Encoding.Default, """", False, True, ",") = False Then
                 psMsg = _T("備份失敗", "") & ":" & lsTable
@@ -487,6 +478,36 @@ ErrorHandler:
 ErrorHandler:
         psMsg = Err.Description
         ErrorSave("SaveLocalData", psPath)
+    End Function
+
+    ''' <summary>The SELECT of psTable's columns but RNo, FileDate and UpdDate, as its text files carry them.</summary>
+    Private Function SelectForText(ByVal psTable As String) As String
+        Dim loNames As New List(Of String)
+        For Each lsCol As String In goFC.Columns(psTable).Keys
+            Select Case UCase(lsCol)
+                Case "RNO", "FILEDATE", "UPDDATE"
+                Case Else
+                    loNames.Add(lsCol)
+            End Select
+        Next
+        Return "SELECT " & String.Join(", ", loNames) & " FROM " & psTable
+    End Function
+
+    ''' <summary>
+    ''' Writes the menu (MENUTYPE, MENUITEM, MENUNOTE) to psFile, a [TABLE] line and the table's
+    ''' rows for each, as LoadDDMenu reads them back on the store's other machines.
+    ''' </summary>
+    Public Function DailyMenuBackup(ByVal psStoreID As String, ByVal psFile As String) As Boolean
+        On Error GoTo ErrorHandler
+        DailyMenuBackup = False
+        For Each lsTable As String In New String() {"MENUTYPE", "MENUITEM", "MENUNOTE"}
+            If WriteText("[" & lsTable & "]", psFile, New UTF8Encoding(False)) = False Then Exit Function
+            If goFC.Execute(SelectForText(lsTable)).WriteToFile(psFile, New UTF8Encoding(False), """", True, True, ",") = False Then Exit Function
+        Next
+        DailyMenuBackup = True
+        Exit Function
+ErrorHandler:
+        ErrorProc("DailyMenuBackup:" & psStoreID)
     End Function
 
     ''' <summary>

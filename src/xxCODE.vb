@@ -63,6 +63,17 @@ Public Class xxCODE
         End Get
     End Property
 
+    ''' <summary>Takes the current row of the head-office result prss (RMDB); RNo, FileDate and UpdDate stay this database's own.</summary>
+    Public Sub GetDataByRM(ByVal prss As RMRST)
+        For i As Integer = 0 To prss.FieldCount - 1
+            Select Case UCase(prss.FieldName(i))
+                Case "RNO", "FILEDATE", "UPDDATE"
+                Case Else
+                    set_Item(prss.FieldName(i), prss(i))
+            End Select
+        Next
+    End Sub
+
 End Class
 
 ''' <summary>
