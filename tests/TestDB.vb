@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Opens the two databases the way the start does, from DAT/AP7.ini, once for all tests, and
+''' Opens the two databases as the start does (src/My/MyApplication.vb), from DAT/AP7.ini, once for all tests, and
 ''' answers the program's modal dialogs.
 ''' </summary>
 Public Module TestDB
@@ -12,19 +12,18 @@ Public Module TestDB
 
     Public Sub Open()
         If mbOpen Then Return
-        Dim lsIni As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "DAT", "AP7.ini")
-        Dim lsCnt As String = "", lsMenu As String = ""
-        For Each lsLine As String In File.ReadAllLines(lsIni)
-            If lsLine.StartsWith("GCNT=") Then lsCnt = lsLine.Substring(5)
-            If lsLine.StartsWith("GCNTMENU=") Then lsMenu = lsLine.Substring(9)
-        Next
         gWorkDir = Path.Combine(Path.GetTempPath(), "velroren-tests")
         Directory.CreateDirectory(gWorkDir)
-        Assert.True(ConnectADO(lsCnt, gCnt, 10))
-        goFC = New FitsConnection(gCnt, lsCnt)
+        InitGlobal("AP7.ini", "")
+        gIDMENUCNTSTR = getIni("PARAM", "GCNTMENU")
+        gCntStr = getIni("PARAM", "GCNT")
         Dim loMenu As ADODB.Connection = Nothing
-        Assert.True(ConnectADO(lsMenu, loMenu, 10))
-        goFC_IDMENU = New FitsConnection(loMenu, lsMenu)
+        Assert.True(ConnectADO(gIDMENUCNTSTR, loMenu, 10))
+        goFC_IDMENU = New FitsConnection(loMenu, gIDMENUCNTSTR)
+        Assert.True(ConnectADO(gCntStr, gCnt, 10))
+        SetDBType(gCntStr)
+        goFC = New FitsConnection(gCnt, gCntStr)
+        initBK3()
         mbOpen = True
     End Sub
 
