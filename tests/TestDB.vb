@@ -27,6 +27,13 @@ Public Module TestDB
         mbOpen = True
     End Sub
 
+    ''' <summary>The program's default instance of form psName (My.Forms.psName), as its own code uses it.</summary>
+    Public Function DefaultForm(ByVal psName As String) As Form
+        Dim loMy As Type = GetType(FitsConnection).Assembly.GetType("VELROREN.My.MyProject")
+        Dim loForms As Object = loMy.GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Return DirectCast(loForms.GetType().GetProperty(psName).GetValue(loForms), Form)
+    End Function
+
     ''' <summary>
     ''' Runs pAction while a timer presses the default button of each program dialog that opens
     ''' (or hides it); returns the texts the dialogs showed.
