@@ -97,9 +97,9 @@ CREATE TABLE xxparam (
     paramname   varchar NOT NULL DEFAULT '',
     paramvalue  varchar NOT NULL DEFAULT '',
     remark      varchar NOT NULL DEFAULT '',
-    userid      varchar NOT NULL DEFAULT '',
     filedate    timestamp,
-    upddate     timestamp
+    upddate     timestamp,
+    userid      varchar NOT NULL DEFAULT ''
 );
 CREATE UNIQUE INDEX xxparam_paramid ON xxparam (paramid);
 

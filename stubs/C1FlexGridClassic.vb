@@ -571,10 +571,10 @@ Namespace C1.Win.C1FlexGrid.Classic
             End If
         End Sub
 
-        ''' <summary>After rows or columns went away: a cursor past the end becomes -1.</summary>
+        ''' <summary>After rows or columns went away: a cursor past the end moves to the last data row, or to -1 when none is left.</summary>
         Private Sub CursorStillValid()
             Dim r As Integer = mRow, c As Integer = mCol
-            If r >= mRows.Count Then r = -1
+            If r >= mRows.Count Then r = If(mRows.Count > mFixedRows, mRows.Count - 1, -1)
             If c >= mCols.Count Then c = -1
             If mRowSel >= mRows.Count Then mRowSel = r
             If mColSel >= mCols.Count Then mColSel = c
