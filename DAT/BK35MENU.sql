@@ -117,3 +117,9 @@ INSERT INTO id_user (grpid, userid, username, userpwd, pwdupddate) VALUES
     ('ADMIN', 'ADMIN', '管理者',
      upper(encode(sha256(convert_to('1234', 'UTF8')), 'hex')),
      to_char(current_date, 'YYYY/MM/DD'));
+
+-- The ADMIN group's rights to the menu's own jobs on 常用作業: 設定營業日 (BK0201) and
+-- 送廚服務設定 (BK0002); SetMenuRight enables a button for a right with RFlag 'Y'.
+INSERT INTO id_right (grpid, apid, progid, rflag, aflag, dflag, uflag, qflag, pflag, cflag) VALUES
+    ('ADMIN', 'BK', 'BK0201', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y'),
+    ('ADMIN', 'BK', 'BK0002', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y');

@@ -575,13 +575,15 @@ CREATE TABLE xxno (
     PRIMARY KEY (notype, nokey)
 );
 
+-- Column order as fmID0104 lists "Select *": 記錄序號|作業人員|作業電腦|程式代號|作業別|記錄訊息|說明|建檔日期.
 CREATE TABLE xxaplog (
     rno         serial PRIMARY KEY,
+    userid      varchar NOT NULL DEFAULT '',
+    posid       varchar NOT NULL DEFAULT '',
     progid      varchar NOT NULL DEFAULT '',
     actionid    varchar NOT NULL DEFAULT '',
     logmsg      varchar NOT NULL DEFAULT '',
     remark      varchar NOT NULL DEFAULT '',
-    userid      varchar NOT NULL DEFAULT '',
     filedate    timestamp
 );
 

@@ -20,11 +20,15 @@ Public Class FitsConnection
         msCntStr = psCntStr
     End Sub
 
-    ''' <summary>Opens a connection of its own on psCntStr.</summary>
+    ''' <summary>Opens a connection of its own on psCntStr; when it does not open, the error is logged and IsOpen is False.</summary>
     Public Sub New(ByVal psCntStr As String)
         msCntStr = psCntStr
         moCnt = New ADODB.Connection
-        moCnt.Open(psCntStr)
+        Try
+            moCnt.Open(psCntStr)
+        Catch ex As Exception
+            WriteErr(ex, "FitsConnection.New")
+        End Try
     End Sub
 
     Public ReadOnly Property Dscp() As DBType
@@ -153,9 +157,10 @@ ErrorHandler:
         ErrorProc("GetNextXXNo:" & psNoType & "/" & psNoKey)
     End Function
 
-    ''' <summary>A date as SQL text, 'yyyy/MM/dd'; Null when it is empty.</summary>
+    ''' <summary>A date as SQL text, 'yyyy/MM/dd', with its time when it has one; Null when it is empty.</summary>
     Public Function QuotDate(ByVal pvDate As Object) As String
         If IsDBNull(pvDate) OrElse CStr(pvDate) = "" Then Return "Null"
+        If CVDate(pvDate).TimeOfDay.Ticks <> 0 Then Return "'" & Format(CVDate(pvDate), "yyyy/MM/dd HH:mm:ss") & "'"
         Return "'" & Format(CVDate(pvDate), "yyyy/MM/dd") & "'"
     End Function
 

@@ -230,8 +230,10 @@ Public Class FitsGrid
         End Set
     End Property
 
+    ''' <summary>The object kept with row pnRow; Nothing for a row the grid does not have (-1 when it holds no data row).</summary>
     Public Property RowData(ByVal pnRow As Integer) As Object
         Get
+            If pnRow < 0 OrElse pnRow >= moGrid.Rows Then Return Nothing
             Return moGrid.RowData(pnRow)
         End Get
         Set(ByVal value As Object)

@@ -3,7 +3,8 @@ Imports System.Text
 
 ''' <summary>
 ''' The rows of one query. Fields are read by name, ignoring case (rs("SumAmt"), rs!SumAmt,
-''' rs.Item("SumAmt")) or by number; a NULL reads as "".
+''' rs.Item("SumAmt")) or by number; a NULL reads as "", and an amount without the trailing
+''' zeros of its column's scale (180.0000 reads as 180), as the program prints amounts.
 ''' </summary>
 Public Class FitsRS
     Private moRS As ADODB.Recordset
@@ -22,6 +23,7 @@ Public Class FitsRS
         Get
             Dim v As Object = moRS.Fields(pvField).Value
             If IsDBNull(v) Then Return ""
+            If TypeOf v Is Decimal Then Return CDec(v) / 1.0000000000000000000000000000D
             Return v
         End Get
     End Property

@@ -534,7 +534,7 @@ ErrProc:
     End Sub
 
     Private Sub cmdKPSlipMinLen_Click(sender As System.Object, e As System.EventArgs) Handles cmdKPSlipMinLen.Click
-        Call ProcTxtParam(txtKPListFontSize)
+        Call ProcTxtParam(txtKPSlipMinLen)
     End Sub
 
     Private Sub chkInvTaxNo_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkInvTaxNo.CheckedChanged

@@ -243,9 +243,9 @@ ErrHand:
         vSQL = vSQL & "  OPDate, CheckDate, ShiftID,"
         vSQL = vSQL & "  CheckNo, BillTime, CustTotal, OrderAmt,"
         vSQL = vSQL & "  Service, Tax, Discount, DelMark, CheckAmt,"
-        vSQL = vSQL & "  CashAmt, PayType, CustNo, "
+        vSQL = vSQL & "  CashAmt, PayType, VIPNo, "
         vSQL = vSQL & "  PayAmt1, PayAmt2, PayAmt3, PayAmt4, "
-        vSQL = vSQL & "  POSID, Remark, VIPNo, "
+        vSQL = vSQL & "  POSID, Remark, CustNo, "
         vSQL = vSQL & "  UserID, FileDate, UpdDate, '' as TblName "
         vSQL = vSQL & " From OCHECK "
         vSQL = vSQL & " WHERE CheckNo = " & QuotStr(pvCheckNo)

@@ -757,7 +757,7 @@ L1:
             vOrderH.CustCount03 = CLng(vRS("CustCount03") & "")
             vOrderH.CustCount04 = CLng(vRS("CustCount04") & "")
             vOrderH.CustTotal = CInt(vRS("CustTotal") & "")
-            vOrderH.OrderAmt = CDec(vRS("OrderAmt") + "")
+            vOrderH.OrderAmt = CDec(vRS("OrderAmt") & "")
             vOrderH.OrderDate = vRS("OrderDate") & ""
             vOrderH.OrderPID = vRS("OrderPID") & ""
             vOrderH.POSID = vRS("POSID") & ""
@@ -840,9 +840,9 @@ L1:
                 Me.fgTemp.Cols = 28
                 Me.fgTemp.Rows = 0
                 Do While Not vRS.EOF
-                    vDetlQty = ValFS(vRS("Qty") + "")
+                    vDetlQty = ValFS(vRS("Qty") & "")
                     vDetlExtQty = ValFS(vRS("DelMark") + "")
-                    vDetlExtAmt = ValFS(vRS("Price") + "")
+                    vDetlExtAmt = ValFS(vRS("Price") & "")
                     ' The net quantity is Qty minus DelMark, and the amount is recomputed as net
                     ' quantity times Price. Example: Qty 3, DelMark 1, Price 80 gives 2 and 160.
                     ' DelMark is kept empty in fgTemp.
@@ -878,12 +878,12 @@ L1:
                     vText = vText & vRS("FileDate") & vbTab
                     vText = vText & vRS("UpdDate")
                     fgTemp.AddItem(vText)
-                    vText = CStr(ValFS(vRS("ListNo") + "")) + vbTab
+                    vText = CStr(ValFS(vRS("ListNo") & "")) + vbTab
                     vText = vText & vRS("ItemName") & vbTab
                     vText = vText & vDetlQty & vbTab
                     vText = vText & vcost
                     fgList.AddItem(vText)
-                    fgList(fgList.Rows - 1, fgList.Cols - 1) = ValFS(vRS("RNo") + "")
+                    fgList(fgList.Rows - 1, fgList.Cols - 1) = ValFS(vRS("RNo") & "")
                     ii = ii + 1
                     vRS.MoveNext()
                 Loop

@@ -8,6 +8,12 @@ Option Explicit On
 Public Class frmPrint
     Private msProgID As String = ""
 
+    Public Sub New()
+        InitializeComponent()
+        ' The sales reports built on this form separate the table columns with # and the rows with ;.
+        vsp.TableSep = "#;"
+    End Sub
+
     Public Property fvProgID() As String
         Get
             Return msProgID

@@ -445,8 +445,8 @@ Namespace C1.Win.C1Command
             For i As Integer = 0 To mPages.Count - 1
                 Dim p As C1DockingTabPage = mPages(i)
                 If p.Bounds <> area Then p.Bounds = area
-                Dim show As Boolean = (i = mSelected)
-                If p.Visible <> show Then p.Visible = show
+                ' Set each time: before the form shows, Visible reads False for every page.
+                p.Visible = (i = mSelected)
             Next
             Invalidate()
         End Sub
