@@ -113,10 +113,12 @@ ErrorHandler:
     ''' <summary>
     ''' Sets what differs between database kinds, read off the connection string: gDBDscp, the
     ''' SQL for the time now (gGetDate), the LIKE wildcard and the statement that reads back a new
-    ''' RNo (gGetNEWRNO).
+    ''' RNo (gGetNEWRNO); gDS is the business database's connection string, which the local
+    ''' ticket host ("(LOCAL)") opens.
     ''' </summary>
     Public Sub SetDBType(ByVal psCntStr As String)
         Dim lsCnt As String = UCase(psCntStr)
+        gDS = psCntStr
         gWildCard = "%"
         If InStr(lsCnt, "POSTGRESQL") > 0 Then
             gDBDscp = "PG_SQL"
