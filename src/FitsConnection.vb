@@ -160,8 +160,9 @@ ErrorHandler:
     ''' <summary>A date as SQL text, 'yyyy/MM/dd', with its time when it has one; Null when it is empty.</summary>
     Public Function QuotDate(ByVal pvDate As Object) As String
         If IsDBNull(pvDate) OrElse CStr(pvDate) = "" Then Return "Null"
-        If CVDate(pvDate).TimeOfDay.Ticks <> 0 Then Return "'" & Format(CVDate(pvDate), "yyyy/MM/dd HH:mm:ss") & "'"
-        Return "'" & Format(CVDate(pvDate), "yyyy/MM/dd") & "'"
+        Dim ldDate As Date = CVDate(pvDate)
+        If ldDate.TimeOfDay.Ticks <> 0 Then Return "'" & Format(ldDate, "yyyy/MM/dd HH:mm:ss") & "'"
+        Return "'" & Format(ldDate, "yyyy/MM/dd") & "'"
     End Function
 
     ''' <summary>The time now as SQL text.</summary>

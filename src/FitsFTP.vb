@@ -144,7 +144,7 @@ Public Class FitsFTP
             If DirExists(psLocalDir) = False Then MakeDirPath(psLocalDir)
             Using loResp As FtpWebResponse = CType(NewRequest(FtpUri(psRemoteFile), WebRequestMethods.Ftp.DownloadFile).GetResponse(), FtpWebResponse)
                 Using loIn As Stream = loResp.GetResponseStream()
-                    Using loOut As New FileStream(Replace(lsLocal, "\", Path.DirectorySeparatorChar), FileMode.Create, FileAccess.Write)
+                    Using loOut As New FileStream(FixPath(lsLocal), FileMode.Create, FileAccess.Write)
                         loIn.CopyTo(loOut)
                     End Using
                 End Using
@@ -154,7 +154,7 @@ Public Class FitsFTP
         Catch ex As Exception
             WriteLog("FitsFTP GetFile " & psRemoteFile & ": " & ex.Message)
             Try
-                If FileExists(lsLocal) Then File.Delete(Replace(lsLocal, "\", Path.DirectorySeparatorChar))
+                If FileExists(lsLocal) Then File.Delete(FixPath(lsLocal))
             Catch ex2 As Exception
             End Try
             Return False
@@ -173,7 +173,7 @@ Public Class FitsFTP
         End If
         Try
             Dim loReq As FtpWebRequest = NewRequest(FtpUri(psRemoteFile), WebRequestMethods.Ftp.UploadFile)
-            Using loIn As New FileStream(Replace(psLocalFile, "\", Path.DirectorySeparatorChar), FileMode.Open, FileAccess.Read)
+            Using loIn As New FileStream(FixPath(psLocalFile), FileMode.Open, FileAccess.Read)
                 loReq.ContentLength = loIn.Length
                 Using loOut As Stream = loReq.GetRequestStream()
                     loIn.CopyTo(loOut)

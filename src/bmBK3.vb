@@ -483,7 +483,7 @@ ErrorHandler:
     End Function
 
     ''' <summary>The SELECT of psTable's columns but RNo, FileDate and UpdDate, as its text files carry them.</summary>
-    Private Function SelectForText(ByVal psTable As String) As String
+    Friend Function SelectForText(ByVal psTable As String) As String
         Dim loNames As New List(Of String)
         For Each lsCol As String In goFC.Columns(psTable).Keys
             Select Case UCase(lsCol)
@@ -503,8 +503,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         DailyMenuBackup = False
         For Each lsTable As String In New String() {"MENUTYPE", "MENUITEM", "MENUNOTE"}
-            If WriteText("[" & lsTable & "]", psFile, New UTF8Encoding(False)) = False Then Exit Function
-            If goFC.Execute(SelectForText(lsTable)).WriteToFile(psFile, New UTF8Encoding(False), """", True, True, ",") = False Then Exit Function
+            If WriteTableBlock(psFile, lsTable, "") = False Then Exit Function
         Next
         DailyMenuBackup = True
         Exit Function

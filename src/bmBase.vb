@@ -278,7 +278,7 @@ Public Module bmBase
 #Region "files and ini"
 
     ' Backslashes as the path separator of this system.
-    Private Function FixPath(ByVal psPath As String) As String
+    Public Function FixPath(ByVal psPath As String) As String
         If Path.DirectorySeparatorChar = "\"c Then Return psPath & ""
         Return Replace(psPath & "", "\", Path.DirectorySeparatorChar)
     End Function

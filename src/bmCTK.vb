@@ -53,7 +53,7 @@ Public Module bmCTK
 
     ' The full path of psFile on this system.
     Private Function FullName(ByVal psFile As String) As String
-        Return Path.GetFullPath(Replace(psFile, "\", Path.DirectorySeparatorChar))
+        Return Path.GetFullPath(FixPath(psFile))
     End Function
 
     ' One line of the request: line breaks in a value would start a new field, so they become spaces.

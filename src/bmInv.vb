@@ -1142,10 +1142,4 @@ ErrorHandler:
 
 #End Region
 
-    ' Backslashes as the path separator of this system.
-    Private Function FixPath(ByVal psPath As String) As String
-        If Path.DirectorySeparatorChar = "\"c Then Return psPath & ""
-        Return Replace(psPath & "", "\", Path.DirectorySeparatorChar)
-    End Function
-
 End Module

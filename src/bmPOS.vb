@@ -117,27 +117,19 @@ ErrorHandler:
     ''' <summary>Writes the rows of poRS to the text file psFile with their field names first, comma separated, each field in double quotes (FitsConnection.LoadText reads it back).</summary>
     Public Function SaveRST2CSV(ByVal poRS As FitsRS, ByVal psFile As String, ByVal pbAppend As Boolean) As Boolean
         On Error GoTo ErrorHandler
-        SaveRST2CSV = poRS.WriteToCSV(Replace(psFile, "\", Path.DirectorySeparatorChar), """", pbAppend)
+        SaveRST2CSV = poRS.WriteToCSV(FixPath(psFile), """", pbAppend)
         Exit Function
 ErrorHandler:
         ErrorProc("SaveRST2CSV:" & psFile)
     End Function
 
-    ' Appends the block of table psTable to psFile: "[TABLE]", then the rows of psSQL (its values
-    ' in paValues) without RNo, FileDate and UpdDate.
-    Private Function WriteTableBlock(ByVal psFile As String, ByVal psTable As String, ByVal psWhere As String, ByVal ParamArray paValues() As Object) As Boolean
-        Dim loNames As New List(Of String)
+    ' Appends the block of table psTable to psFile: "[TABLE]", then its rows that psWhere picks
+    ' (its values in paValues) without RNo, FileDate and UpdDate.
+    Friend Function WriteTableBlock(ByVal psFile As String, ByVal psTable As String, ByVal psWhere As String, ByVal ParamArray paValues() As Object) As Boolean
         Dim loRS As FitsRS
-        For Each lsCol As String In goFC.Columns(psTable).Keys
-            Select Case UCase(lsCol)
-                Case "RNO", "FILEDATE", "UPDDATE"
-                Case Else
-                    loNames.Add(lsCol)
-            End Select
-        Next
-        loRS = goFC.ExecuteP("SELECT " & String.Join(", ", loNames) & " FROM " & psTable & " " & psWhere, paValues)
+        loRS = goFC.ExecuteP(SelectForText(psTable) & " " & psWhere, paValues)
         If WriteText("[" & psTable & "]", psFile) = False Then Return False
-        Return loRS.WriteToFile(Replace(psFile, "\", Path.DirectorySeparatorChar), New UTF8Encoding(False), """", True, True, ",")
+        Return loRS.WriteToFile(FixPath(psFile), New UTF8Encoding(False), """", True, True, ",")
     End Function
 
     ''' <summary>
@@ -200,9 +192,9 @@ ErrorHandler:
         For Each loBlock As KeyValuePair(Of String, StringBuilder) In loBlocks
             lsTable = loBlock.Key
             If FileExists(lsTmp) Then Kill(lsTmp)
-            File.WriteAllText(Replace(lsTmp, "\", Path.DirectorySeparatorChar), loBlock.Value.ToString, New UTF8Encoding(False))
+            File.WriteAllText(FixPath(lsTmp), loBlock.Value.ToString, New UTF8Encoding(False))
             If pbAppend = False Then goFC.Execute("DELETE FROM " & lsTable)
-            If goFC.LoadText(Replace(lsTmp, "\", Path.DirectorySeparatorChar), lsTable, lnTotal, lnSkip, Nothing) = False Then
+            If goFC.LoadText(FixPath(lsTmp), lsTable, lnTotal, lnSkip, Nothing) = False Then
                 WriteLog("LoadDDMenu:" & lsTable & " " & _T("載入失敗", ""))
                 lbOK = False
             Else

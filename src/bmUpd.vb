@@ -18,11 +18,6 @@ Public Module bmUpd
         Return Trim(goFC.Param("AP7Host", ""))
     End Function
 
-    ' A file of this system: backslashes as this system's separator.
-    Private Function SysPath(ByVal psPath As String) As String
-        Return Replace(psPath, "\", Path.DirectorySeparatorChar)
-    End Function
-
     ''' <summary>
     ''' Fetches psFile from the server folder psRemoteDir ("/" or "" is the top folder) into the
     ''' folder psLocalDir, replacing the file there. With pbCheckNew only a server copy newer than
@@ -68,7 +63,7 @@ Public Module bmUpd
         If pbCheckNew And FileExists(lsLocal) Then
             lvDate = loFTP.FileDate(psFile)
             If lvDate IsNot Nothing Then
-                If CDate(lvDate) <= File.GetLastWriteTime(SysPath(lsLocal)) Then
+                If CDate(lvDate) <= File.GetLastWriteTime(FixPath(lsLocal)) Then
                     lsMsg = _T("程式已是最新版本:", "") & psFile
                     WriteLog(lsMsg)
                     frmMsg.ShowMsg(lsMsg, "", False)
@@ -88,9 +83,9 @@ Public Module bmUpd
         End If
         If FileExists(lsLocal) Then
             If FileExists(lsBak) Then Kill(lsBak)
-            File.Move(SysPath(lsLocal), SysPath(lsBak))
+            File.Move(FixPath(lsLocal), FixPath(lsBak))
         End If
-        File.Move(SysPath(lsNew), SysPath(lsLocal))
+        File.Move(FixPath(lsNew), FixPath(lsLocal))
 
         lsMsg = _T("更新程式OK:", "") & lsLocal
         WriteLog(lsMsg)

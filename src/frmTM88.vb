@@ -39,27 +39,7 @@ Public Class frmTM88
     ''' "CPrinter") is an installed printer or a device the settings map to a file.
     ''' </summary>
     Public Function IsPrinterInstalled(ByVal psPrinter As String) As Boolean
-        On Error GoTo ErrorHandler
-        Dim i As Integer
-        Dim sPrinter As String
-        IsPrinterInstalled = False
-        sPrinter = ResolvePrinter(psPrinter)
-        If sPrinter = "" Then Exit Function
-        If bmBase.GetDevFile(sPrinter) <> "" Then
-            IsPrinterInstalled = True
-            Exit Function
-        End If
-        For i = 0 To vsp.NDevices - 1
-            If String.Compare(vsp.Devices(i), sPrinter, True) = 0 Then
-                IsPrinterInstalled = True
-                Exit Function
-            End If
-        Next
-ExitHere:
-        Exit Function
-ErrorHandler:
-        ErrorSave("frmTM88_IsPrinterInstalled", psPrinter)
-        Resume ExitHere
+        Return frmVSPBlank.IsPrinterInstalled(ResolvePrinter(psPrinter))
     End Function
 
     ''' <summary>A printer named after an AP7/KP setting ("CPrinter", "BillPrinter"…) is the printer that setting holds.</summary>
