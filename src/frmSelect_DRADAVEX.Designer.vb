@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class frmSelect_DRADAVEX
+Partial Class frmSelect
     Inherits System.Windows.Forms.Form
 
     'Form 覆寫 Dispose 以清除元件清單。
@@ -23,7 +23,7 @@ Partial Class frmSelect_DRADAVEX
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSelect_DRADAVEX))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSelect))
         Me.fgList = New C1.Win.C1FlexGrid.Classic.C1FlexGridClassic()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.cmdExit = New System.Windows.Forms.Button()
@@ -106,7 +106,7 @@ Partial Class frmSelect_DRADAVEX
         Me.Controls.Add(Me.txtInfo)
         Me.Font = New System.Drawing.Font("新細明體", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(136, Byte))
         Me.MinimizeBox = False
-        Me.Name = "frmSelect_DRADAVEX"
+        Me.Name = "frmSelect"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "frmSelect_DRADAVEX"
         CType(Me.fgList, System.ComponentModel.ISupportInitialize).EndInit()

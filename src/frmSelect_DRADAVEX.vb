@@ -4,7 +4,7 @@ Imports C1.Win.C1FlexGrid
 Imports C1.Win.C1FlexGrid.Classic
 Imports ADODB
 
-Public Class frmSelect_DRADAVEX
+Public Class frmSelect
     Private _grid As FitsGrid = Nothing
     Private _selectKey As String = ""
     Private _selectCol As Integer = -1
