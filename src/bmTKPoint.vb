@@ -141,7 +141,7 @@ L1:
         vTPoint = CInt(ValFS(vRS("TPoint") & ""))
 
         If pbShowDetail = True Then
-            vSQL = "select TransDate, ItemType, Point, Remark, FileDate "
+            vSQL = "select TransDate, ItemType, Point, Remark, '' as Memo, FileDate "
             vSQL += " from VIPPointI "
             vSQL = vSQL & " Where vipno = " & QuotStr(psCustNo, False)
             ' History is listed newest first by rno.

@@ -475,7 +475,7 @@ ErrorHand:
         ' The KP error file is per day. When it does not exist the click does nothing.
         lsFilename = gBK35EXEPATH & "\KP_ERR_" & gvNoByDate & ".TXT"
         If FileExists(lsFilename) Then
-            OpenTxtFile(lsFilename)
+            fmKPQuery.ShowQry()
             Exit Sub
         End If
         Exit Sub

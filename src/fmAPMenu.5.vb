@@ -445,7 +445,7 @@ ErrHandler:
     End Sub
 
     Private Sub cmdID0104_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdID0104.Click
-        MenuProc(sender.Tag)
+        fmID0104.ShowDialog()
     End Sub
 
     Private Sub cmdBKSQLbackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBKSQLbackup.Click

@@ -313,6 +313,7 @@ ErrorHandler:
         If frmComboR.PickSQL(vSQL, psMsg, "", "", "") = False Then
             Exit Sub
         End If
+        txtUserID.Text = psMsg
         Exit Sub
 ErrorHandler:
         ErrorProc("txtUserID_DoubleClick")

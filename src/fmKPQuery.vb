@@ -272,7 +272,7 @@ End_Check:
       txtErrMsg.Text = ""
       txtErrMsg.Visible = False
     Else
-      r0 = New System.IO.StreamReader(sFileName, System.Text.Encoding.Default)
+      r0 = New System.IO.StreamReader(FixPath(sFileName), System.Text.Encoding.Default)
       vSYSDev = ""
       While Not r0.EndOfStream
         vSYSDev = vSYSDev & r0.ReadLine & vbCrLf

@@ -29,9 +29,9 @@ Partial Public Class fmOPQuery
         lvCustNo = ""
         If fg1.Row >= 1 Then
             Dim lvOPDate As String = fg1.Item(fg1.Row, 0)
-            Dim lvUserID As String = fg1.Item(fg1.Row, 4)
+            Dim lvUserID As String = fg1.Item(fg1.Row, FG1_UserID)
             Dim lvCheckNo As String = fg1.Item(fg1.Row, 3)
-            Dim lvCheckTime As String = fg1.Item(fg1.Row, 11)
+            Dim lvCheckTime As String = fg1.Item(fg1.Row, FG1_BillTime)
             Dim lvRemark As String = fg1.Item(fg1.Row, FG1_Remark)
             Dim lvDelMark As String = fg1.Item(fg1.Row, 10)
             Dim lvSeqPOSID As Object
