@@ -403,6 +403,8 @@ ErrorHandler:
         End If
         Dim loInfo As New ProcessStartInfo(Path.GetFullPath(FixPath(psFile)))
         loInfo.UseShellExecute = True
+        ' Off Windows no opener is registered for text files: the text viewer l3afpad shows it.
+        If Path.DirectorySeparatorChar <> "\"c Then loInfo = New ProcessStartInfo("l3afpad", """" & loInfo.FileName & """") With {.UseShellExecute = False}
         Process.Start(loInfo)
         Exit Sub
 ErrorHandler:

@@ -40,7 +40,7 @@ Partial Public Class fmAPMenu
         mKey = Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\", False)
         sAK = mKey.GetSubKeyNames()
         For Each sPK In sAK
-            If sPK <> "ID_KIT" Then
+            If UCase(sPK) <> "ID_KIT" Then
                 mSubKey = mKey.OpenSubKey(sPK)
                 sBK = mSubKey.GetSubKeyNames
                 ' Only values two levels down (app\section\key) are exported. Values sitting

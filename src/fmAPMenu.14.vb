@@ -511,7 +511,7 @@ ErrorHandler:
         If frmNumKey.ShowInput(lsTmp, _T("輸入區號")) = False Then GoTo ExitProc
 
         txtDispTBLArea.Text = lsTmp
-        SaveSetting("AP7", "WS", "DispTBLArea", lsTmp)
+        SaveSetting("AP7", "WS", "DispTBLarea", lsTmp)
 
 ExitProc:
         On Error Resume Next

@@ -349,7 +349,7 @@ ErrorHandler:
         Me.txtEscP_SpaceL.Text = GetSetting("AP7", "KP", "EscP_SpaceL")
         Me.txtEscP_SpaceC.Text = GetSetting("AP7", "KP", "EscP_SpaceC")
 
-        Me.txtDispTBLArea.Text = GetSetting("AP7", "WS", "DispTBLArea")
+        Me.txtDispTBLArea.Text = GetSetting("AP7", "WS", "DispTBLarea")
 
 
         ' EDC_Type and DirectType are read from section "IP", while the other EDC values come from

@@ -247,9 +247,7 @@ ErrHandler:
             If frmANumKey.ShowInput2(sText, "COM6/COM7/...") = False Then GoTo ErrExit
         End If
         txtCDPort.Text = sText
-        ' The key is spelled "CDport" in this store, so any reader of the setting must use the
-        ' same spelling.
-        SaveSetting("AP7", "CD", "CDport", sText)
+        SaveSetting("AP7", "CD", "CDPort", sText)
 ErrExit:
         On Error Resume Next
         frm = Nothing

@@ -214,7 +214,7 @@ ErrorHandler:
         loMenu.MenuNo = 4
         loMenu.APID = "BK"
         loMenu.Caption = _T("預製生產管理", "")
-        vSQL = "SELECT MenuNo From ID_MENU"
+        vSQL = "SELECT MenuNo, Caption From ID_MENU"
         vSQL = vSQL & " WHERE APID = 'BK'"
         vSQL = vSQL & "   AND MenuNo = " & loMenu.MenuNo
         loRs = goFC_IDMENU.Execute(vSQL, 0)
