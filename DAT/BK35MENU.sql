@@ -123,3 +123,7 @@ INSERT INTO id_user (grpid, userid, username, userpwd, pwdupddate) VALUES
 INSERT INTO id_right (grpid, apid, progid, rflag, aflag, dflag, uflag, qflag, pflag, cflag) VALUES
     ('ADMIN', 'BK', 'BK0201', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y'),
     ('ADMIN', 'BK', 'BK0002', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y');
+
+-- The ADMIN group's right to 作業記錄檔查詢 (ID0104), which opens the menu's own fmID0104.
+INSERT INTO id_right (grpid, apid, progid, rflag, aflag, dflag, uflag, qflag, pflag, cflag) VALUES
+    ('ADMIN', 'BK', 'ID0104', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y');
