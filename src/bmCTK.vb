@@ -7,7 +7,8 @@ Imports System.Text
 ''' ProcCTK writes the request fields to C:\CTK\CTK_IN.TXT, one "Name=Value" line each, runs
 ''' CTK.exe with the request and reply file names as its arguments, waits for it to end and reads
 ''' the reply fields back from C:\CTK\CTK_OUT.TXT in the same form. A reply that carries an
-''' ErrorMsg is a failed request. Without the folder or the program the request fails with the
+''' ErrorMsg is a failed request. A ticket request sent without a service gets the ticket's
+''' service back in TKAPID. Without the folder or the program the request fails with the
 ''' message the POS start shows for it.
 ''' </summary>
 Public Module bmCTK
@@ -127,8 +128,8 @@ Public Module bmCTK
         End If
         WriteLog("ProcCTK:" & puCTK.TKAPID & "/" & puCTK.TxnType & " " & puCTK.TKNo & " " & puCTK.CTK_Request)
 
-        ' The files are named to the gateway with their full path.
-        lsCmd = """" & lsExe & """ """ & FullName(lsIn) & """ """ & FullName(lsOut) & """"
+        ' The program and the files are named with their full path.
+        lsCmd = """" & FullName(lsExe) & """ """ & FullName(lsIn) & """ """ & FullName(lsOut) & """"
         If ShellAndWait(lsCmd, 0, lnTimeOut) = False Then
             puCTK.ErrorMsg = _T("CTK連線逾時或無法執行", "") & "(" & lnTimeOut & ")"
             GoTo ExitProc
@@ -156,6 +157,8 @@ Public Module bmCTK
                     puCTK.TKPrice = CDec(ValFS(lsValue))
                 Case "LINE_CARDNO"
                     puCTK.LINE_CardNo = lsValue
+                Case "TKAPID"
+                    puCTK.TKAPID = lsValue
             End Select
         Next
         WriteLog("ProcCTK Reply:" & puCTK.CTK_RCode & " " & puCTK.RMSG & " " & puCTK.ErrorMsg)
