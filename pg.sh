@@ -14,6 +14,11 @@ PORT=5432
 ROLE=ap7
 ROLE_PWD=ap7
 DATABASES=(BKSQL BK35MENU)
+# The head office's database (vouchers and member points, param TKHost) and the member system's
+# (bmDRADAVEX's lookups), from DAT/BHQ.sql and DAT/Switch.sql; BHQ is opened with the two logins
+# that fmTK2.vb and bmTKPoint.vb name.
+HQ_DATABASES=(BHQ Switch)
+HQ_LOGINS=("db_user:db_password" "IDSA:YOUR_PASSWORD")
 
 ROOT="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 PGDIR="${VELROREN_PGDIR:-/var/tmp/velroren-pg}"
@@ -80,8 +85,11 @@ if [ "$RESET" = 0 ]; then
     for db in "${DATABASES[@]}"; do
         ap7_psql "$db" -At -c 'select 1 from xxparam limit 1' >/dev/null 2>&1 || loaded=0
     done
+    for db in "${HQ_DATABASES[@]}"; do
+        ap7_psql "$db" -At -c 'select 1' >/dev/null 2>&1 || loaded=0
+    done
     if [ "$loaded" = 1 ]; then
-        echo "pg.sh: ready: host=$HOST port=$PORT user=$ROLE databases ${DATABASES[*]}"
+        echo "pg.sh: ready: host=$HOST port=$PORT user=$ROLE databases ${DATABASES[*]} ${HQ_DATABASES[*]}"
         exit 0
     fi
 fi
@@ -102,11 +110,17 @@ if [ -z "$(admin -c "select 1 from pg_roles where rolname = '$ROLE'")" ]; then
     echo "pg.sh: creating role $ROLE"
     admin -c "create role $ROLE login password '$ROLE_PWD'"
 fi
+for login in "${HQ_LOGINS[@]}"; do
+    if [ -z "$(admin -c "select 1 from pg_roles where rolname = '${login%%:*}'")" ]; then
+        echo "pg.sh: creating role ${login%%:*}"
+        admin -c "create role \"${login%%:*}\" login password '${login#*:}'"
+    fi
+done
 
 # The program connects as ap7, so ap7 owns everything the file creates.
 load() { ap7_psql "$1" --single-transaction -f "$2" >/dev/null; }
 
-for db in "${DATABASES[@]}"; do
+for db in "${DATABASES[@]}" "${HQ_DATABASES[@]}"; do
     sql="$ROOT/DAT/$db.sql"
     [ -f "$sql" ] || die "missing $sql"
     # Npgsql does not fold DATABASE=BKSQL to lower case, so the names are created quoted.
@@ -124,4 +138,4 @@ for db in "${DATABASES[@]}"; do
     fi
 done
 
-echo "pg.sh: ready: host=$HOST port=$PORT user=$ROLE databases ${DATABASES[*]}"
+echo "pg.sh: ready: host=$HOST port=$PORT user=$ROLE databases ${DATABASES[*]} ${HQ_DATABASES[*]}"
