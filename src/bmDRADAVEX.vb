@@ -17,6 +17,9 @@ Module bmDRADAVEX
 
         'EHRMS
         sCNN = "Provider=SQLOLEDB.1;Password=<password>;Persist Security Info=True;User ID=POS;Initial Catalog=Switch;Data Source=192.168.1.72"
+        ' Param DRADAVEX_ServIDCnt, when set, is the connection string used instead.
+        Dim sParamCnt As String = ""
+        If GetParamValue("DRADAVEX_ServIDCnt", sParamCnt) AndAlso Trim(sParamCnt) <> "" Then sCNN = Trim(sParamCnt)
         gvSYS_DB = New FitsConnection(sCNN)
 
         vSQL = "select DEPARTMENT_CODE, DEPARTMENT_CNAME"
@@ -61,6 +64,9 @@ PROC_ERR:
         DRADAVEX_getCompanyID = ""
         'EHRMS
         sCNN = "Provider=SQLOLEDB.1;Password=<password>;Persist Security Info=True;User ID=POS;Initial Catalog=Switch;Data Source=192.168.1.72"
+        ' Param DRADAVEX_CompanyCnt, when set, is the connection string used instead.
+        Dim sParamCnt As String = ""
+        If GetParamValue("DRADAVEX_CompanyCnt", sParamCnt) AndAlso Trim(sParamCnt) <> "" Then sCNN = Trim(sParamCnt)
         vCMYId = New FitsConnection(sCNN)
 
         vSQL = "select VAT_Number, CMY_Name"
@@ -93,6 +99,9 @@ PROC_ERR:
         Dim vCard As FitsConnection
 
         sCNN = "Provider=SQLOLEDB.1;Password=<password>;Persist Security Info=True;User ID=POS;Initial Catalog=Switch;Data Source=192.168.1.48"
+        ' Param DRADAVEX_CardNbrCnt, when set, is the connection string used instead.
+        Dim sParamCnt As String = ""
+        If GetParamValue("DRADAVEX_CardNbrCnt", sParamCnt) AndAlso Trim(sParamCnt) <> "" Then sCNN = Trim(sParamCnt)
         vCard = New FitsConnection(sCNN)
 
         vSQL = "select card_nbr, local_name, mobile, member_id "
