@@ -3,7 +3,8 @@
 #
 #   ./pg.sh           start the server if nothing answers on 127.0.0.1:5432, then create the
 #                     role ap7 and the databases BKSQL and BK35MENU when they are missing
-#   ./pg.sh --reset   the same, but drop and reload both databases
+#                     (and the head office's BHQ and the member system's Switch, with their logins)
+#   ./pg.sh --reset   the same, but drop and reload the databases
 #
 # The cluster lives in $VELROREN_PGDIR (default /var/tmp/velroren-pg) and runs as the
 # postgres system user when this script runs as root. Shared by .ci/run and the README.

@@ -609,6 +609,13 @@ INSERT INTO menuitem (typeno, itemno, itemname, itemcode, price1) VALUES
     (2, 1, '紅茶',   'B001',  40),
     (2, 2, '咖啡',   'B002',  60);
 
+-- Vouchers on the head office's database BHQ (param TKHost): CtrlFlag TS sells 餐券100 from its
+-- issued range, TU redeems it (fmTK2 looks the type up by the name without its last two characters).
+INSERT INTO menutype (typeno, typename) VALUES (3, '票券');
+INSERT INTO menuitem (typeno, itemno, itemname, itemcode, price1, ctrlflag) VALUES
+    (3, 1, '餐券100',     'T001',  100, 'TS'),
+    (3, 2, '餐券100抵用', 'T002', -100, 'TU');
+
 INSERT INTO tblarea (areano, areaname) VALUES (1, '大廳');
 
 INSERT INTO tblinfo (areano, tblno, tblname, tblseat, disptop, displeft, dispwidth, dispheight, filedate) VALUES

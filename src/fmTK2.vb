@@ -980,7 +980,8 @@ ErrHand:
             goFC.SQL = goFC.SQL & "   And DelMark <> 'V' "
             goFC.SQL = goFC.SQL & " group by TKtype "
             goFC.SQL = goFC.SQL & " Order by TKtype "
-            vRS = goFC.Execute("", 0)
+            ' The redemptions are on the ticket host, as the list below them.
+            vRS = mCnt.Execute(goFC.SQL, 0)
             vTmp = "<800#<1500#>900;"
             vHeader = "類別#說明#抵用張數;"
             Call .AddTable(vTmp, "", vHeader)

@@ -65,28 +65,28 @@ Public Class HeadOfficeTests
                     Assert.Contains("找不到票券發行資料", loShown)
                     Assert.Equal(0, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkno = 'A00300'")(0)))
 
-                    ' A00120-A00122 sold: one batch and three tickets, priced from the item.
-                    loKeys = New Queue(Of String)({"A00120", "A00122"})
+                    ' A00190-A00192 sold: one batch and three tickets, priced from the item.
+                    loKeys = New Queue(Of String)({"A00190", "A00192"})
                     Drive(Sub() Assert.True(loTK.ShowFormTS("A1-1", "餐券100", 100, liCount, lsNoB, lsNoE)),
                           Function(f) Answer(f, loKeys, loTK, "cmdTKNoB", "cmdSTKNoE", "cmdExec"))
-                    Assert.Equal({"3", "A00120", "A00122"}, New String() {liCount, lsNoB, lsNoE})
-                    Dim rs = loHQ.ExecuteP("select * from tk_h where tknob = 'A00120' and storeid = ?", gStoreID)
-                    Assert.Equal({"A1", "CS0001", "A00122", "3", "300"}, New String() {rs("TKType"), rs("CSNO"), rs("TKNoE"), CInt(rs("TKCount")), CInt(rs("TKAmt"))})
-                    Assert.Equal(3, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkbatch = ? and tkno between 'A00120' and 'A00122' and tkprice = 100", rs("TKBatch"))(0)))
+                    Assert.Equal({"3", "A00190", "A00192"}, New String() {liCount, lsNoB, lsNoE})
+                    Dim rs = loHQ.ExecuteP("select * from tk_h where tknob = 'A00190' and storeid = ?", gStoreID)
+                    Assert.Equal({"A1", "CS0001", "A00192", "3", "300"}, New String() {rs("TKType"), rs("CSNO"), rs("TKNoE"), CInt(rs("TKCount")), CInt(rs("TKAmt"))})
+                    Assert.Equal(3, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkbatch = ? and tkno between 'A00190' and 'A00192' and tkprice = 100", rs("TKBatch"))(0)))
 
-                    ' Redeemed: A00120 and the next one through the count, and A00500, never issued.
-                    loKeys = New Queue(Of String)({"A00120", "2", "A00500"})
+                    ' Redeemed: A00190 and the next one through the count, and A00500, never issued.
+                    loKeys = New Queue(Of String)({"A00190", "2", "A00500"})
                     loShown = Drive(Sub() Assert.True(loTK.ShowFormTU("A1-1", "餐券100抵用", liCount, lsNoB, lsNoE)),
                                     Function(f) Answer(f, loKeys, loTK, "cmdTKNoB_1", "cmdInputTKCount", "cmdTKNoB_1", "cmdUse"))
                     Assert.Contains("有1張票券有問題，是否只要核銷沒有問題的票券", loShown)
                     Dim fgErr = DirectCast(Ctl(loTK, "fgErrTK"), C1FlexGridClassic)
                     Assert.Equal({"A00500", "票券號不合法"}, New String() {fgErr(1, 0), fgErr(1, 1)})
-                    Assert.Equal({"2", "A00120", "A00121"}, New String() {liCount, lsNoB, lsNoE})
-                    Assert.Equal(2, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkno between 'A00120' and 'A00122' and ustoreid = ? and tkdateu = ?", gStoreID, CDate(gOPDate))(0)))
+                    Assert.Equal({"2", "A00190", "A00191"}, New String() {liCount, lsNoB, lsNoE})
+                    Assert.Equal(2, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkno between 'A00190' and 'A00192' and ustoreid = ? and tkdateu = ?", gStoreID, CDate(gOPDate))(0)))
                 End Sub)
         Finally
-            loHQ.ExecuteP("delete from tk_i where tkno between 'A00100' and 'A00599'")
-            loHQ.ExecuteP("delete from tk_h where tknob between 'A00100' and 'A00599'")
+            loHQ.ExecuteP("delete from tk_i where tkno between 'A00190' and 'A00192'")
+            loHQ.ExecuteP("delete from tk_h where tknob = 'A00190'")
         End Try
     End Sub
 
