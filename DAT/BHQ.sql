@@ -142,10 +142,10 @@ CREATE TABLE vippointi (
 INSERT INTO xxcode (codetype, code, dscp, filedate) VALUES ('TKTYPE', 'A1', '餐券100', now());
 -- Issued range A00100-A00199 of type A1.
 INSERT INTO tk_c (csno, tktype, tknob, tknoe) VALUES ('CS0001', 'A1', 'A00100', 'A00199');
--- A member with 500 points.
-INSERT INTO cust (custno, custname, mobile, tpoint, filedate) VALUES ('M0001', '王小明', '0912345678', 500, now());
+-- A member with 500 points (a number, as the POS's number keypad takes it).
+INSERT INTO cust (custno, custname, mobile, tpoint, filedate) VALUES ('10001', '王小明', '0912345678', 500, now());
 INSERT INTO vippointi (vipno, vipname, transdate, itemtype, point, remark, filedate)
-    VALUES ('M0001', '王小明', current_date, '開卡贈點', 500, 'HQ', now());
+    VALUES ('10001', '王小明', current_date, '開卡贈點', 500, 'HQ', now());
 
 GRANT SELECT, INSERT, UPDATE, DELETE ON ALL TABLES IN SCHEMA public TO db_user, "IDSA";
 GRANT USAGE ON ALL SEQUENCES IN SCHEMA public TO db_user, "IDSA";
