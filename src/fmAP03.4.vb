@@ -347,6 +347,21 @@ Partial Public Class fmAP03
         moInvPrn.InvE_UCardLine_3 = ""
         moInvPrn.InvE_UCardLine_4 = ""
         moInvPrn.InvE_UCardLine_5 = ""
+        ' A check paid by the EasyCard reader's program (ProcExtPayment) prints that deduction.
+        If GetSetting("BK3", "SYS", "UCardPort", "") <> "" And msEDC_TYPE <> "聯信電票" Then
+            Dim vUCardPay As String = ","
+            For i As Integer = 0 To mPayList.Count - 1
+                If mPayList(i).Paid Then vUCardPay = vUCardPay & mPayList(i).PayDscp & ","
+            Next
+            If msUsePayExt = "Y" Then vUCardPay = vUCardPay & lblPayExt.Text & ","
+            If InStr(vUCardPay, ",悠遊卡,") > 0 Or InStr(vUCardPay, ",悠遊卡E,") > 0 Then
+                moInvPrn.InvE_UCardLine_1 = fmUCardPay3.INVE_UCARDMSG_1
+                moInvPrn.InvE_UCardLine_2 = fmUCardPay3.INVE_UCARDMSG_2
+                moInvPrn.InvE_UCardLine_3 = fmUCardPay3.INVE_UCARDMSG_3
+                moInvPrn.InvE_UCardLine_4 = fmUCardPay3.INVE_UCARDMSG_4
+                moInvPrn.InvE_UCardLine_5 = fmUCardPay3.INVE_UCARDMSG_5
+            End If
+        End If
 
         Dim vTblName As String
         ' The table name is only passed into the invoice data when it ends in 入, 費 or 收.

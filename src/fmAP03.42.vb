@@ -160,7 +160,8 @@ ErrHand:
 
     ''' <summary>
     ''' Charges one external payment. A pay type that matches no case, or a wallet or e-ticket type
-    ''' whose msEDC_TYPE is not "聯信電票", returns True without contacting any terminal.
+    ''' whose msEDC_TYPE is not "聯信電票", returns True without contacting any terminal; 悠遊卡
+    ''' then goes to the EasyCard reader's program when its port is set.
     ''' </summary>
     Private Function ProcExtPayment(psPayTypeDscp As String, pdPayAmt As Decimal) As Boolean
         Dim vStr As String, vAnswer As String = ""
@@ -215,6 +216,15 @@ ErrHand:
                             vStr = "交易失敗. 錯誤訊息:" & vEDCData_EXT_U.ErrorMsg
                             frmMsg.ShowMsg(vStr, "", False)
                             Exit Function
+                        End If
+                    Case Else
+                        ' The EasyCard reader's own program (fmUCardPay3), once its port is set.
+                        If GetSetting("BK3", "SYS", "UCardPort", "") <> "" Then
+                            If fmUCardPay3.ShowDeduct(FormatFS(pdPayAmt, "0"), vAnswer) = False Then
+                                fmUCardPay3.Hide()
+                                Exit Function
+                            End If
+                            fmUCardPay3.Hide()
                         End If
 
                 End Select

@@ -88,8 +88,8 @@ ErrHandler:
 
     ''' <summary>
     ''' Entry point for callers. psTxnType is matched case-insensitively against "damt", "addamt",
-    ''' "query" and "isucard"; anything else shows a message and returns False. psCardNo and
-    ''' piLogRNo are filled only for damt and addamt. pdDeductAmt can be less than piTxnAmt when the
+    ''' "query", "isucard", "addpoint" and "dpoint"; anything else shows a message and returns
+    ''' False. psCardNo and piLogRNo are filled for damt, addamt and the point moves. pdDeductAmt can be less than piTxnAmt when the
     ''' card balance is short.
     ''' </summary>
     Public Function DoESVCard(ByVal psTxnType As String, ByVal psOrderPID As String, ByVal piTxnAmt As Decimal, ByVal piTxnPoint As Integer,
@@ -116,6 +116,14 @@ ErrHandler:
                 ShowQuery2()
             Case "isucard" '開卡
                 If Not ShowIsuCard2() Then GoTo ErrExit
+            Case "addpoint"
+                If Not ShowAddPoint2(piTxnPoint) Then GoTo ErrExit
+                psCardNo = CardNo
+                piLogRNo = LogRNo
+            Case "dpoint"
+                If Not ShowDedutPoint2(piTxnPoint) Then GoTo ErrExit
+                psCardNo = CardNo
+                piLogRNo = LogRNo
             Case Else
 
                 Dim vMsg As String = "不支援此交易型式:" & psTxnType & "，本作業無法執行"

@@ -673,7 +673,7 @@ L1:
 
         ' The response is read with the system default code page, and its lines are rejoined with
         ' CRLF before the tags are searched.
-        loSR = New IO.StreamReader(mvFileName_RES, System.Text.Encoding.Default)
+        loSR = New IO.StreamReader(FixPath(mvFileName_RES), System.Text.Encoding.Default)
         Do While Not (loSR.EndOfStream)
             lsXMLData = lsXMLData & loSR.ReadLine() & vbCrLf
         Loop
@@ -1749,7 +1749,7 @@ L1:
         lsTmp = ""
         lsAns = ""
 
-        loSR = New IO.StreamReader(lsSample, System.Text.Encoding.UTF8)
+        loSR = New IO.StreamReader(FixPath(lsSample), System.Text.Encoding.UTF8)
         Do While Not (loSR.EndOfStream)
             lsTmp = lsTmp & loSR.ReadLine() & vbCrLf
         Loop
