@@ -55,9 +55,51 @@ Public Module bmBase
         Public Name As String = ""
         Public FileName As String = ""
         Public Port As SerialPort
+        Public Link As PtyLink
+        Public TimeOut As Integer
     End Class
     Private moDevs As New Dictionary(Of Integer, DevPort)
     Private mnLastDev As Integer = 0
+
+    ' A pseudo-terminal (as socat makes for a device's far end) taken as the serial port: it
+    ' refuses the modem-line calls a SerialPort makes, so it is opened as a file, once for the run,
+    ' and a reader thread keeps the bytes that come in until the far end goes.
+    Private Class PtyLink
+        Public Open As Boolean = True
+        Public File As FileStream
+        Public Bytes As New Concurrent.BlockingCollection(Of Byte)
+    End Class
+    Private moLinks As New Dictionary(Of String, PtyLink)
+
+    Private Function OpenPtyLink(ByVal psPath As String) As PtyLink
+        Dim loLink As PtyLink = Nothing
+        SyncLock moLinks
+            If moLinks.TryGetValue(psPath, loLink) AndAlso loLink.Open Then
+                Dim b As Byte
+                Do While loLink.Bytes.TryTake(b)
+                Loop
+                Return loLink
+            End If
+            loLink = New PtyLink
+            loLink.File = New FileStream(psPath, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+            moLinks(psPath) = loLink
+        End SyncLock
+        Dim loThread As New Threading.Thread(Sub()
+                                                 Dim n As Integer
+                                                 Try
+                                                     Do
+                                                         n = loLink.File.ReadByte()
+                                                         If n < 0 Then Exit Do
+                                                         loLink.Bytes.Add(CByte(n))
+                                                     Loop
+                                                 Catch ex As Exception
+                                                 End Try
+                                                 loLink.Open = False
+                                             End Sub)
+        loThread.IsBackground = True
+        loThread.Start()
+        Return loLink
+    End Function
 
 #Region "text and numbers"
 
@@ -1026,7 +1068,13 @@ ErrorHandler:
                     loDev.Port.ReadTimeout = pnTimeOut
                     loDev.Port.WriteTimeout = pnTimeOut
                 End If
-                loDev.Port.Open()
+                Try
+                    loDev.Port.Open()
+                Catch ex As IOException When File.Exists(Trim(psName))
+                    loDev.Port = Nothing
+                    loDev.Link = OpenPtyLink(Trim(psName))
+                    loDev.TimeOut = If(pnTimeOut > 0, pnTimeOut, -1)
+                End Try
             End If
         Catch ex As Exception
             WriteErr(ex, "PortOpen " & psName)
@@ -1054,6 +1102,9 @@ ErrorHandler:
         Try
             If loDev.Port IsNot Nothing Then
                 loDev.Port.Write(pbData, 0, pbData.Length)
+            ElseIf loDev.Link IsNot Nothing Then
+                loDev.Link.File.Write(pbData, 0, pbData.Length)
+                loDev.Link.File.Flush()
             Else
                 Using loFile As New FileStream(FixPath(loDev.FileName), FileMode.Append, FileAccess.Write, FileShare.ReadWrite)
                     loFile.Write(pbData, 0, pbData.Length)
@@ -1071,14 +1122,18 @@ ErrorHandler:
         Dim loDev As DevPort = GetDev(phDev)
         Dim n As Integer
         pnRead = 0
-        If loDev Is Nothing OrElse loDev.Port Is Nothing OrElse pnLen <= 0 Then Return False
+        If loDev Is Nothing OrElse (loDev.Port Is Nothing And loDev.Link Is Nothing) OrElse pnLen <= 0 Then Return False
         If pbBuf Is Nothing Then
             ReDim pbBuf(pnLen - 1)
         ElseIf pbBuf.Length < pnLen Then
             ReDim Preserve pbBuf(pnLen - 1)
         End If
         Try
-            Do While pnRead < pnLen
+            Do While pnRead < pnLen And loDev.Link IsNot Nothing
+                If Not loDev.Link.Bytes.TryTake(pbBuf(pnRead), loDev.TimeOut) Then Exit Do
+                pnRead += 1
+            Loop
+            Do While pnRead < pnLen And loDev.Port IsNot Nothing
                 n = loDev.Port.Read(pbBuf, pnRead, pnLen - pnRead)
                 If n <= 0 Then Exit Do
                 pnRead += n

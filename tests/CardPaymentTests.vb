@@ -1,0 +1,92 @@
+Imports System.IO
+Imports System.Windows.Forms
+
+''' <summary>
+''' 結帳 by card on the POS, each card reaching its stand-in (stubs/): the card terminal over a
+''' socat pseudo-terminal, the stored-value host, EasyCard's ICERAPI.exe. A stand-in approves only
+''' while the test's own .APPROVE file lies beside it.
+''' </summary>
+Public Class CardPaymentTests
+    Private ReadOnly msExe As String = AddBackslash(AppDomain.CurrentDomain.BaseDirectory, "/")
+
+    Public Sub New()
+        TestDB.Open()
+    End Sub
+
+    ' 結帳 of one 炒飯 (120) on table A1, the whole amount on pay button psPayButton, then 收款.
+    Private Function PayByCard(ByVal poPOS As Form, ByVal psPayButton As String, ByVal pAnswer As Func(Of Form, Boolean)) As List(Of String)
+        RingUp(poPOS, "炒飯")
+        Drive(Sub() DirectCast(Ctl(poPOS, "cmdShowCheck"), Button).PerformClick())
+        Drive(Sub() DirectCast(Ctl(poPOS, psPayButton), Button).PerformClick(), Function(f) KeyIn(f, "120"))
+        Return Drive(Sub() DirectCast(Ctl(poPOS, "cmdCheck"), Button).PerformClick(),
+                     Function(f) pAnswer(f) OrElse PickTable(f, "A1"))
+    End Function
+
+    ' The card terminal: socat joins the pseudo-terminal psPort to the stand-in's input and output.
+    Private Function StartTerminal(ByVal psPort As String) As Process
+        Dim loTerm As Process = Process.Start("socat", "pty,raw,echo=0,link=" & psPort & " EXEC:""mono " & msExe & "EDCTerm.exe""")
+        For i As Integer = 1 To 50
+            If File.Exists(psPort) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return loTerm
+    End Function
+
+    Private Function MaxRNo(ByVal psTable As String) As Integer
+        Return Count("select coalesce(max(rno), 0) from " & psTable)
+    End Function
+
+    ' Removes what a test saved: the checks after RNo piCheck with their orders, and the card logs.
+    Private Sub DeleteSince(ByVal piCheck As Integer, ByVal psLog As String, ByVal piLog As Integer)
+        goFC.ExecuteP("delete from orderi where refcheckno in (select checkno from ocheck where rno > ?)", piCheck)
+        goFC.ExecuteP("delete from orderh where checkno in (select checkno from ocheck where rno > ?)", piCheck)
+        goFC.ExecuteP("delete from ocheck where rno > ?", piCheck)
+        goFC.ExecuteP("delete from " & psLog & " where rno > ?", piLog)
+    End Sub
+
+    ' A card payment on the terminal: declined (05) and the cashier stops, or approved while the
+    ' test's file lies beside the terminal, logged in VCardLog as ProcEDC_EXT does.
+    <Theory>
+    <InlineData("DIRECT", False)>
+    <InlineData("聯信電票", True)>
+    Public Sub CardTerminal_DeclinesUnlessTheTestApproves(ByVal psEDCType As String, ByVal pbApprove As Boolean)
+        Dim lsPort As String = Path.Combine(Path.GetTempPath(), "velroren-edc-" & Format(Now, "HHmmssfff"))
+        Dim lsApprove As String = msExe & "EDCTerm.APPROVE"
+        Dim loTerm As Process = StartTerminal(lsPort)
+        Dim loPOS As Form = Nothing
+        Dim liCheck As Integer = MaxRNo("ocheck"), liLog As Integer = MaxRNo("vcardlog")
+        SaveSetting("AP7", "IP", "EDC_Type", psEDCType)
+        SaveSetting("AP7", "EDC", "Port", lsPort)
+        If pbApprove Then File.WriteAllText(lsApprove, "")
+        Try
+            loPOS = OpenPOS("A1")
+            ' The terminal's dialog runs the exchange itself; a refusal asks the cashier, who stops.
+            Dim loShown = PayByCard(loPOS, "cmdPayAmt1", Function(f) f.Name = "fmEDC" OrElse (f.Name = "frmSure" AndAlso Tap(f, "cmdCancel")))
+            If pbApprove Then
+                Assert.Equal(1, Count("select count(*) from ocheck where rno > ? and checkamt = 120", liCheck))
+                Dim rs = goFC.ExecuteP("select * from vcardlog where rno > ?", liLog)
+                Assert.Equal("信用卡", rs("TxnType"))
+                Assert.Equal(120D, CDec(rs("TxnAmt")))
+                Assert.Matches("^\d{6}$", CStr(rs("Remark")))
+                rs.MoveNext()
+                Assert.True(rs.EOF)
+            Else
+                Assert.Contains(loShown, Function(s) s.Contains("刷卡機連線授權失敗") And s.Contains("0005"))
+                Assert.Equal(0, Count("select count(*) from ocheck where rno > ?", liCheck))
+                Assert.True(Ctl(loPOS, "pnlCheck").Visible)
+            End If
+        Finally
+            If loPOS IsNot Nothing Then loPOS.Close()
+            File.Delete(lsApprove)
+            loTerm.Kill()
+            DeleteSince(liCheck, "vcardlog", liLog)
+            DeleteSetting("AP7", "IP", "EDC_Type")
+            DeleteSetting("AP7", "EDC", "Port")
+        End Try
+    End Sub
+
+    Private Function Tap(ByVal f As Form, ByVal psButton As String) As Boolean
+        Press(f, psButton)
+        Return True
+    End Function
+End Class
