@@ -862,6 +862,8 @@ ErrorHandler:
     Public Function StartDoc(ByVal psFile As String, Optional ByVal pnStyle As Integer = 1) As Boolean
         On Error GoTo ErrorHandler
         Dim loInfo As New ProcessStartInfo(FixPath(psFile))
+        ' Mono's shell start takes a leading "C:" for a drive and drops it: a file here goes by its full path.
+        If File.Exists(loInfo.FileName) Then loInfo.FileName = Path.GetFullPath(loInfo.FileName)
         loInfo.UseShellExecute = True
         loInfo.WindowStyle = WinStyle(pnStyle)
         Process.Start(loInfo)

@@ -85,6 +85,82 @@ Public Class CardPaymentTests
         End Try
     End Sub
 
+    ' Pay type 5 named psPayType for one test; a new POS reads it.
+    Private Sub SetPayType5(ByVal psPayType As String)
+        goFC.ExecuteP("delete from xxcode where codetype = 'PayType' and code = '5'")
+        If psPayType <> "" Then goFC.ExecuteP("insert into xxcode (codetype, code, dscp, filedate) values ('PayType', '5', ?, ?)", psPayType, Now)
+    End Sub
+
+    ' 儲值抵扣 on the stored-value host, which declines (05) with no card presented; the cashier
+    ' stops, and nothing is saved or logged.
+    <Fact>
+    Public Sub StoredValuePayment_Declined()
+        Dim lsDir As String = Path.Combine(Path.GetTempPath(), "velroren-svc-" & Format(Now, "HHmmssfff"))
+        Dim loHost As Process = Process.Start("mono", """" & msExe & "SVCHost.exe"" """ & lsDir & """")
+        Dim loPOS As Form = Nothing
+        Dim liCheck As Integer = MaxRNo("ocheck"), liLog As Integer = MaxRNo("vcardlog")
+        Dim laParams() As String = {"SVCTYPE", "SVC_DIR", "SVC_CardAmtID", "SVC_CouponID"}
+        goFC.SetParamValue("SVCTYPE", "Y")
+        goFC.SetParamValue("SVC_DIR", lsDir)
+        goFC.SetParamValue("SVC_CardAmtID", "A1")
+        goFC.SetParamValue("SVC_CouponID", "P1")
+        SetPayType5("儲值抵扣")
+        Try
+            loPOS = OpenPOS("A1")
+            Dim loShown = PayByCard(loPOS, "cmdPayAmt5", Function(f) f.Name = "frmSure" AndAlso Tap(f, "cmdCancel"))
+            Assert.Contains("儲值卡交易失敗, 回應碼:05", loShown)
+            Assert.Contains("與卡機通訊有誤, 是否要繼續作業?", loShown)
+            Assert.Equal(0, Count("select count(*) from ocheck where rno > ?", liCheck))
+            Assert.Equal(0, Count("select count(*) from vcardlog where rno > ?", liLog))
+        Finally
+            If loPOS IsNot Nothing Then loPOS.Close()
+            loHost.Kill()
+            SetPayType5("")
+            For Each lsParam As String In laParams
+                goFC.ExecuteP("delete from xxparam where paramid = ?", lsParam)
+            Next
+            gvSVCTYPE = ""
+            DeleteSince(liCheck, "vcardlog", liLog)
+            Directory.Delete(lsDir, True)
+        End Try
+    End Sub
+
+    ' 悠遊卡 on the EasyCard reader's program, approved for the card the test lays on the reader:
+    ' the check is saved, the deduction logged in UCardLog2, and its lines are ready for the receipt.
+    <Fact>
+    Public Sub EasyCardDeduction_Approved_GivesTheReceiptLines()
+        Dim lsCard As String = "ICER" & Format(Now, "HHmmssfff")
+        Dim lsApprove As String = msExe & "C:/UDongle2/ICERAPI.APPROVE"
+        Dim loPOS As Form = Nothing
+        Dim liCheck As Integer = MaxRNo("ocheck"), liLog As Integer = MaxRNo("ucardlog2")
+        SaveSetting("BK3", "SYS", "UCardPort", "COM7")
+        SetPayType5("悠遊卡")
+        File.WriteAllLines(lsApprove, {"CardNo=" & lsCard, "Balance=500", "DeviceID=RD01"})
+        Try
+            loPOS = OpenPOS("A1")
+            PayByCard(loPOS, "cmdPayAmt5", Function(f) False)
+            Assert.Equal(1, Count("select count(*) from ocheck where rno > ? and checkamt = 120", liCheck))
+            Dim rs = goFC.ExecuteP("select * from ucardlog2 where rno > ?", liLog)
+            Assert.Equal(lsCard, rs("CardID"))
+            Assert.Equal(120D, CDec(rs("TxnAmt")))
+            Assert.Equal(380D, CDec(rs("BalanceAmt")))
+            Dim loUCard = TestDB.DefaultForm("fmUCardPay3")
+            Assert.False(loUCard.Visible)
+            Dim laLines = {"INVE_UCARDMSG_1", "INVE_UCARDMSG_2", "INVE_UCARDMSG_3", "INVE_UCARDMSG_4", "INVE_UCARDMSG_5"}.Select(Function(n) CStr(loUCard.GetType().GetField(n).GetValue(loUCard))).ToArray()
+            Assert.Matches("悠遊卡 +120$", laLines(0))
+            Assert.Contains(lsCard, laLines(1))
+            Assert.Contains("RD01", laLines(2))
+            Assert.Matches("交易前餘額 +500 ", laLines(3))
+            Assert.Matches("扣款 +120 餘額 +380$", laLines(4))
+        Finally
+            If loPOS IsNot Nothing Then loPOS.Close()
+            File.Delete(lsApprove)
+            SetPayType5("")
+            DeleteSetting("BK3", "SYS", "UCardPort")
+            DeleteSince(liCheck, "ucardlog2", liLog)
+        End Try
+    End Sub
+
     Private Function Tap(ByVal f As Form, ByVal psButton As String) As Boolean
         Press(f, psButton)
         Return True
