@@ -120,7 +120,7 @@ L1:
         lsPath = GetPath(mvFileName_RES) & "\LOG"
         If Not DirExists(lsPath) Then
             On Error Resume Next
-            MkDir(lsPath)
+            MkDir(FixPath(lsPath))
             If Err.Number <> 0 Then
                 lsPath = GetPath(mvFileName_RES)
             End If
@@ -1333,7 +1333,7 @@ L1:
         Dim fileName As Object
 
         If Not DirExists(lsBlc) Then
-            MkDir(lsBlc)
+            MkDir(FixPath(lsBlc))
         End If
 
         '複製dat檔到Blc資料夾
