@@ -123,3 +123,34 @@ INSERT INTO id_user (grpid, userid, username, userpwd, pwdupddate) VALUES
 INSERT INTO id_right (grpid, apid, progid, rflag, aflag, dflag, uflag, qflag, pflag, cflag) VALUES
     ('ADMIN', 'BK', 'BK0201', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y'),
     ('ADMIN', 'BK', 'BK0002', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y');
+
+-- The programs (ID_PROG, APID BK) that the 常用作業 buttons' Tags name, and the ADMIN group's
+-- full rights to each, so that the rights form (fmGroupRight) lists them and SetMenuRight
+-- enables their buttons.
+INSERT INTO id_prog (apid, progid, progname, progtype) VALUES
+    ('BK', 'BK0101', '桌號區別設定', 'EXE'), ('BK', 'BK0102', '班別時段設定', 'EXE'),
+    ('BK', 'BK0103', '餐飲Menu設定', 'EXE'), ('BK', 'BK0104', '基本資料載入轉出', 'EXE'),
+    ('BK', 'BK0105', 'Menu列印', 'EXE'), ('BK', 'BK0201', '設定營業日', 'EXE'),
+    ('BK', 'BK0208', '交班作業', 'EXE'), ('BK', 'BK0209', '日結作業', 'EXE'),
+    ('BK', 'BK0220', '帳務查詢', 'EXE'), ('BK', 'BK0213', '補印交班表', 'EXE'),
+    ('BK', 'BK0301', '補印日報表', 'EXE'), ('BK', 'BK0302', '時段分析表', 'EXE'),
+    ('BK', 'BK0303', '銷售排行榜', 'EXE'), ('BK', 'BK0306', '月營收統計表', 'EXE'),
+    ('BK', 'BK0309', '銷售分類統計', 'EXE'), ('BK', 'BHQ0601', '客戶訂單管理', 'EXE'),
+    ('BK', 'BHQ0611', '訂單彙總表(依交期)', 'EXE'), ('BK', 'BHQ0615', '分店訂單彙總表', 'EXE'),
+    ('BK', 'BHQ0616', '宅配日報表', 'EXE'), ('BK', 'BK0401', '生產日報表', 'EXE'),
+    ('BK', 'BKPO', '分店訂貨-生產計劃', 'EXE'), ('BK', 'BK0403', '生產資料輸入', 'EXE'),
+    ('BK', 'BK0308', '用料分析表', 'EXE'), ('BK', 'BK0110', '物料建檔作業', 'EXE'),
+    ('BK', 'BK0111', '用料管理(BOM)', 'EXE'), ('BK', 'BK0215', '庫存盤點作業', 'EXE'),
+    ('BK', 'BK0217', '進貨入庫作業', 'EXE'), ('BK', 'VIP101', '客戶基本資料', 'EXE'),
+    ('BK', 'VIP201', '客戶資料分析報表', 'EXE'), ('BK', 'VIP202', '客戶郵寄列印', 'EXE'),
+    ('BK', 'VIP203', '客戶生日報表列印', 'EXE'), ('BK', 'BKPunch', '出勤刷卡', 'EXE'),
+    ('BK', 'BK0216', '出勤報表作業', 'EXE'), ('BK', 'BK0002', '送廚服務設定', 'EXE'),
+    ('BK', 'BK0012', '資料清檔作業', 'EXE'), ('BK', 'BKSQLbackup', 'SQL資料庫備份作業', 'EXE'),
+    ('BK', 'BK0011', '資料庫復原作業', 'EXE'), ('BK', 'ID0104', '作業記錄檔查詢', 'EXE'),
+    ('BK', 'ID0103', '代碼檔維護', 'EXE'), ('BK', 'BKSendBHQ', '分店資料傳送作業', 'EXE');
+
+INSERT INTO id_right (grpid, apid, progid, progname, rflag, aflag, dflag, uflag, qflag, pflag, cflag)
+    SELECT 'ADMIN', p.apid, p.progid, p.progname, 'Y', 'Y', 'Y', 'Y', 'Y', 'Y', 'Y'
+      FROM id_prog p
+     WHERE p.apid = 'BK'
+       AND NOT EXISTS (SELECT 1 FROM id_right r WHERE r.grpid = 'ADMIN' AND r.apid = p.apid AND r.progid = p.progid);
