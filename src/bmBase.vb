@@ -735,8 +735,8 @@ ErrorHandler:
         laTry.Add(psProg)
         If Not Path.IsPathRooted(FixPath(psProg)) Then laTry.Add(AddBackslash(App.Path) & psProg)
         For Each s As String In laTry.ToArray()
-            If FileExists(s) Then Return FixPath(s)
-            If GetFileExt(s) = "" AndAlso FileExists(s & ".exe") Then Return FixPath(s & ".exe")
+            If FileExists(s) Then Return Path.GetFullPath(FixPath(s))
+            If GetFileExt(s) = "" AndAlso FileExists(s & ".exe") Then Return Path.GetFullPath(FixPath(s & ".exe"))
         Next
         Return FixPath(psProg)
     End Function

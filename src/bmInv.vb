@@ -20,7 +20,7 @@ Public Module bmInv
     Private Const msFileNOBENext As String = "InvNoBENext.txt"
     Private Const msFileNextTerm As String = "invNextTerm.txt"
     Private Const msFileLast As String = "invLast.txt"
-    Private Const msFileData As String = "invdata.txt"
+    Private Const msFileData As String = "InvData.txt"
 
     Private moRandom As New Random()
 

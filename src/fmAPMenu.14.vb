@@ -690,7 +690,7 @@ ErrorHandler:
         lsMsg = gPOSID & ": cmdReadInvSrv"
         WriteLog(lsMsg)
 
-        SR = New StreamReader(lsFile, System.Text.Encoding.UTF8)
+        SR = New StreamReader(FixPath(lsFile), System.Text.Encoding.UTF8)
         Do While SR.EndOfStream = False
             lsLine = SR.ReadLine()
             ' Only the text between the first and second "=" becomes the value, so a value that

@@ -52,4 +52,50 @@ Public Class OutsideProgramTests
             SaveSetting("SYS", "AP7", "WorkDir", lsWorkDir)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' 發票設定's initialisation (cmdInvE_init) with InvPost.exe: INIT leaves InvData.txt for the
+    ''' tax number InvHead1, GetNext hands out the range that SetInvNoBE takes into use, and the
+    ''' second GetNext a further range, which bmInv's SetInvNoBE then takes in turn.
+    ''' </summary>
+    <Fact>
+    Public Sub InvE_Init_GetsRangesFromInvPost()
+        Dim laKeys() As String = {"IP|InvE_Dir", "IP|MinInvNo", "IP|MaxInvNo", "IP|NextInvNo", "IP|ApplyNumber", "IP|InvYear", "IP|InvMonth", "IP|InvNoBE_Next", "IP|APIPassword",
+                                  "IP|InvPrintType", "IP|InvPrintPort", "IP|PrintInvoice", "IP|PrintDetail", "IP|POS", "SYS|InvE", "SYS|POSID"}
+        Dim laOld = laKeys.Select(Function(k) GetSetting("BK3", Split(k, "|")(0), Split(k, "|")(1), "")).ToList()
+        Dim lsHead As String = "", lsCwd As String = Environment.CurrentDirectory
+        Dim loMenu As Form = Nothing
+        goFC.GetParamValue("InvHead1", lsHead)
+        Try
+            goFC.SetParamValue("InvHead1", "12345678")
+            SaveSetting("BK3", "SYS", "POSID", "P1")
+            Environment.CurrentDirectory = App.Path
+            Dim loShown = Drive(Sub()
+                                    loMenu = TestDB.DefaultForm("fmAPMenu")
+                                    ClickHidden(DirectCast(loMenu.Controls.Find("cmdInvE_init", True).First(), Button))
+                                End Sub,
+                                Function(f)
+                                    If f.Name <> "frmCombo" Then Return False
+                                    Dim loGrid As Object = f.Controls.Find("fgCode", True).First()
+                                    loGrid.Row = 2
+                                    Press(f, "cmdOK")
+                                    Return True
+                                End Function)
+            Assert.Equal("電子發票作業設定成功", loShown.Last())
+            Dim lsDir As String = FixPath(GetSetting("BK3", "IP", "InvE_Dir", ""))
+            Assert.Equal("12345678,P1", File.ReadAllText(Path.Combine(lsDir, "InvData.txt")).Trim())
+            Dim lsMin As String = GetSetting("BK3", "IP", "MinInvNo", "")
+            Assert.Matches("^[A-Z]{2}\d{8}$", lsMin)
+            Assert.Equal(lsMin, GetSetting("BK3", "IP", "NextInvNo", ""))
+            Assert.True(SetInvNoBE(lsDir, ""))
+            Assert.True(Val(Mid(GetSetting("BK3", "IP", "MinInvNo", ""), 3)) > Val(Mid(lsMin, 3)))
+        Finally
+            If loMenu IsNot Nothing Then loMenu.Dispose()
+            Environment.CurrentDirectory = lsCwd
+            goFC.SetParamValue("InvHead1", lsHead)
+            For i As Integer = 0 To laKeys.Length - 1
+                SaveSetting("BK3", Split(laKeys(i), "|")(0), Split(laKeys(i), "|")(1), laOld(i))
+            Next
+        End Try
+    End Sub
 End Class
