@@ -617,3 +617,7 @@ INSERT INTO tblinfo (areano, tblno, tblname, tblseat, disptop, displeft, dispwid
     (1, 3, 'A3', 6, 300, 3900, 1500, 1200, now());
 
 INSERT INTO shift (shiftid, shiftname) VALUES ('1', '早班');
+
+-- The update server (bmUpd, fmLoadAP): the FTP server that ftp.sh starts on this machine.
+INSERT INTO xxparam (paramid, paramname, paramvalue, filedate) VALUES
+    ('AP7Host', '程式更新主機', '127.0.0.1:2121', now());

@@ -40,7 +40,7 @@ Public Module bmUpd
             Exit Function
         End If
         psLocalDir = Trim(psLocalDir)
-        lsLocal = AddBackslash(psLocalDir) & psFile
+        lsLocal = AddBackslash(psLocalDir) & LocalName(psLocalDir, psFile)
         lsNew = lsLocal & ".NEW"
         lsBak = lsLocal & ".BAK"
 
@@ -75,7 +75,7 @@ Public Module bmUpd
 
         If DirExists(psLocalDir) = False Then MakeDirPath(psLocalDir)
         If FileExists(lsNew) Then Kill(lsNew)
-        If loFTP.GetFile(psLocalDir, psFile, Nothing, psFile & ".NEW") = False Then
+        If loFTP.GetFile(psLocalDir, psFile, Nothing, GetFileName(lsNew)) = False Then
             lsMsg = _T("下載程式失敗:", "") & psRemoteDir & "/" & psFile
             WriteLog(lsMsg)
             frmMsg.ShowMsg(lsMsg, "", False)
@@ -100,6 +100,16 @@ ExitProc:
 ErrorHandler:
         ErrorProc("FetchProg:" & psFile)
         Resume ExitProc
+    End Function
+
+    ' psFile as the folder psDir names it when only the case differs (VELROREN.EXE is VELROREN.exe
+    ' on Linux), so that the file the program runs is the one replaced.
+    Private Function LocalName(ByVal psDir As String, ByVal psFile As String) As String
+        If FileExists(AddBackslash(psDir) & psFile) Or Not DirExists(psDir) Then Return psFile
+        For Each lsFile As String In Directory.GetFiles(FixPath(psDir))
+            If String.Compare(Path.GetFileName(lsFile), psFile, True) = 0 Then Return Path.GetFileName(lsFile)
+        Next
+        Return psFile
     End Function
 
     ''' <summary>Fetches psFile from the server folder psRemoteDir into psLocalDir, replacing the file there.</summary>

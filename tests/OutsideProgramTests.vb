@@ -98,4 +98,53 @@ Public Class OutsideProgramTests
             Next
         End Try
     End Sub
+
+    ''' <summary>
+    ''' An update from the FTP server that ftp.sh starts (here on a free port, serving a folder of
+    ''' the test's): the server's AP7 copy, newer than the program's, replaces it; the program's
+    ''' file, named in another case here (.exe for .EXE), is the one replaced and kept as .BAK.
+    ''' </summary>
+    <Fact>
+    Public Sub FTPUpdateProg_FetchesNewerFile()
+        Dim lsHost As String = gsAP7Host
+        Dim lsDir As String = Path.Combine(Path.GetTempPath(), "velroren-ftp-" & Guid.NewGuid().ToString("N"))
+        Dim lsLocal As String = Path.Combine(App.Path, "TUPD.exe")
+        Dim loListen As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        loListen.Start()
+        Dim lnPort As Integer = CType(loListen.LocalEndpoint, Net.IPEndPoint).Port
+        loListen.Stop()
+        Dim loInfo As New ProcessStartInfo("bash", Path.Combine(App.Path, "..", "ftp.sh")) With {.UseShellExecute = False}
+        loInfo.EnvironmentVariables("VELROREN_FTPDIR") = lsDir
+        loInfo.EnvironmentVariables("VELROREN_FTPPORT") = CStr(lnPort)
+        Dim loServer As Process = Process.Start(loInfo)
+        Try
+            For i As Integer = 1 To 100
+                If Directory.Exists(Path.Combine(lsDir, "AP7")) Then
+                    Try
+                        Using c As New Net.Sockets.TcpClient("127.0.0.1", lnPort)
+                        End Using
+                        Exit For
+                    Catch ex As Net.Sockets.SocketException
+                    End Try
+                End If
+                Threading.Thread.Sleep(100)
+            Next
+            File.WriteAllText(lsLocal, "old")
+            File.SetLastWriteTime(lsLocal, Now.AddDays(-1))
+            File.WriteAllText(Path.Combine(lsDir, "AP7", "TUPD.EXE"), "new")
+            gsAP7Host = "127.0.0.1:" & lnPort
+            Dim lbOK As Boolean = False
+            Dim loShown = Drive(Sub() lbOK = FTPUpdateProg("TUPD.EXE", True))
+            Assert.True(lbOK)
+            Assert.Equal({"更新程式OK:" & AddBackslash(App.Path) & "TUPD.exe"}, loShown)
+            Assert.Equal("new", File.ReadAllText(lsLocal))
+            Assert.Equal("old", File.ReadAllText(lsLocal & ".BAK"))
+        Finally
+            gsAP7Host = lsHost
+            If Not loServer.HasExited Then loServer.Kill()
+            File.Delete(lsLocal)
+            File.Delete(lsLocal & ".BAK")
+            Directory.Delete(lsDir, True)
+        End Try
+    End Sub
 End Class
