@@ -71,8 +71,8 @@ Public Class FitsGrid
     End Sub
 
     ''' <summary>
-    ''' Column names split by "|", the first for column 0; Item, FindRow, ColHidden and
-    ''' LoadRowByRecordSet find columns by them. An empty part leaves that column without a name.
+    ''' Column names split by "|", the first for column 0, also set as the grid's ColKey; Item,
+    ''' FindRow, ColHidden and LoadRowByRecordSet find columns by them. An empty part leaves that column without a name.
     ''' </summary>
     Public Property ColNames() As String
         Get
@@ -80,6 +80,10 @@ Public Class FitsGrid
         End Get
         Set(ByVal value As String)
             moNames = New List(Of String)((value & "").Split("|"c))
+            ' The grid keeps them as its column keys too, for code that reads grid(row, key).
+            For lnCol As Integer = 0 To Math.Min(moNames.Count, moGrid.Cols) - 1
+                moGrid.ColKey(lnCol) = moNames(lnCol)
+            Next
         End Set
     End Property
 

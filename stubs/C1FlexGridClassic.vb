@@ -43,6 +43,7 @@ Namespace C1.Win.C1FlexGrid.Classic
             Public Align As Integer = NoAlign
             Public FixedAlign As Integer = NoAlign
             Public DataType As Type
+            Public Key As String = ""
         End Class
 
         ''' <summary>The editor shown over a cell; it keeps Enter, Tab and Esc for the grid.</summary>
@@ -336,6 +337,33 @@ Namespace C1.Win.C1FlexGrid.Classic
                 Invalidate()
             End Set
         End Property
+
+        ''' <summary>The cell value in the column whose key is colKey (see ColIndex).</summary>
+        Default Public Property Item(ByVal row As Integer, ByVal colKey As String) As Object
+            Get
+                Return Item(row, ColIndex(colKey))
+            End Get
+            Set(ByVal value As Object)
+                Item(row, ColIndex(colKey)) = value
+            End Set
+        End Property
+
+        ''' <summary>The key that names column col ("" when none).</summary>
+        Public Property ColKey(ByVal col As Integer) As String
+            Get
+                CheckCol(col)
+                Return mCols(col).Key
+            End Get
+            Set(ByVal value As String)
+                CheckCol(col)
+                mCols(col).Key = value & ""
+            End Set
+        End Property
+
+        ''' <summary>The column whose key is key, ignoring case; -1 when none is.</summary>
+        Public Function ColIndex(ByVal key As String) As Integer
+            Return mCols.FindIndex(Function(c) String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase))
+        End Function
 
         ''' <summary>The cell text.</summary>
         Public Property TextMatrix(ByVal row As Integer, ByVal col As Integer) As String

@@ -1,0 +1,52 @@
+Imports System.Windows.Forms
+
+''' <summary>Promotions (fmPromo, param CalcPromo) applied by the POS's checkout.</summary>
+Public Class PromoTests
+    Public Sub New()
+        TestDB.Open()
+    End Sub
+
+    <Fact>
+    Public Sub CashSale_WithTwoRules_AddsTheirDiscountLines_AndChargesTheDiscountedAmount()
+        Dim lsOldType2 As String = ""
+        Dim lbHadType2 As Boolean = goFC.GetParamValue("CalcPromoType2", lsOldType2)
+        Dim loPOS As Form = Nothing
+        Dim lsCheckNo As String = ""
+        Try
+            goFC.SetParamValue("CalcPromo", "Y")
+            ' 牛肉麵 with 炒飯 for 250 (300 - 50); then 10% off a bill of 100 or more (250 - 25).
+            Dim lsSQL As String = "insert into promol2 (promoname, promotype, checkitem, matchitem, matchqty, pricecode, pdateb, pdatee) values (?, ?, ?, ?, ?, ?, ?, ?)"
+            goFC.ExecuteP(lsSQL, "T套餐", "AB", "牛肉麵", "炒飯", "1", "250", gOPDate, gOPDate)
+            goFC.ExecuteP(lsSQL, "T九折", "TD", "TOTAL", "", "100", "0.9", gOPDate, gOPDate)
+            Dim liLastNo As Integer = LastNo("CK", gvNoByDate)
+            loPOS = OpenPOS("A1")
+            RingUp(loPOS, "牛肉麵")
+            RingUp(loPOS, "炒飯")
+
+            Dim loShown = Drive(Sub() DirectCast(Ctl(loPOS, "cmdCashCheck"), Button).PerformClick(),
+                                Function(f) KeyIn(f, "300") OrElse PickTable(f, "A1"))
+            Assert.Contains("原消費額: 300" & vbCrLf & "促銷折價: -75" & vbCrLf & "優惠金額: 225", loShown)
+            Assert.Contains(loShown, Function(s) s.Contains("現收:300") And s.Contains("找零:75"))
+
+            lsCheckNo = Mid(gvNoByDate, 3) & Format(LastNo("CK", gvNoByDate), "0000")
+            Assert.True(LastNo("CK", gvNoByDate) > liLastNo)
+            Assert.Equal(225D, CDec(goFC.ExecuteP("select checkamt from ocheck where checkno = ?", lsCheckNo)(0)))
+            Dim rs = goFC.ExecuteP("select itemname, amt from orderi where refcheckno = ? and amt < 0 order by itemname", lsCheckNo)
+            Assert.Equal("T九折", rs(0))
+            Assert.Equal(-25D, CDec(rs(1)))
+            rs.MoveNext()
+            Assert.Equal("T套餐", rs(0))
+            Assert.Equal(-50D, CDec(rs(1)))
+        Finally
+            If loPOS IsNot Nothing Then loPOS.Close()
+            goFC.ExecuteP("delete from promol2 where promoname like 'T%'")
+            goFC.ExecuteP("delete from xxparam where paramid = 'CalcPromo'")
+            If Not lbHadType2 Then goFC.ExecuteP("delete from xxparam where paramid = 'CalcPromoType2'")
+            If lsCheckNo <> "" Then
+                goFC.ExecuteP("delete from orderi where refcheckno = ?", lsCheckNo)
+                goFC.ExecuteP("delete from orderh where checkno = ?", lsCheckNo)
+                goFC.ExecuteP("delete from ocheck where checkno = ?", lsCheckNo)
+            End If
+        End Try
+    End Sub
+End Class
