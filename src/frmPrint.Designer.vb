@@ -14,9 +14,8 @@ Partial Class frmPrint
         '
         'frmPrint
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(792, 560)
+        ' Size and scaling come from frmVSPBlank, whose InitializeComponent has already scaled
+        ' the form with its buttons; scaling again here would push the buttons past the width.
         Me.Name = "frmPrint"
         Me.Text = "frmPrint"
         Me.ResumeLayout(False)
