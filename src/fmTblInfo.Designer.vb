@@ -29,6 +29,7 @@ Partial Class fmTblInfo
         Me.lblMode = New System.Windows.Forms.Label()
         Me.pnlBottom = New System.Windows.Forms.Panel()
         Me.lblMsg = New System.Windows.Forms.Label()
+        Me.cmdQuery = New System.Windows.Forms.Button()
         Me.cmdChgTbl = New System.Windows.Forms.Button()
         Me.cmdMenu = New System.Windows.Forms.Button()
         Me.cmdExit = New System.Windows.Forms.Button()
@@ -94,6 +95,7 @@ Partial Class fmTblInfo
         Me.pnlBottom.BackColor = System.Drawing.SystemColors.ButtonFace
         Me.pnlBottom.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlBottom.Controls.Add(Me.lblMsg)
+        Me.pnlBottom.Controls.Add(Me.cmdQuery)
         Me.pnlBottom.Controls.Add(Me.cmdChgTbl)
         Me.pnlBottom.Controls.Add(Me.cmdMenu)
         Me.pnlBottom.Controls.Add(Me.cmdExit)
@@ -115,9 +117,19 @@ Partial Class fmTblInfo
         Me.lblMsg.Location = New System.Drawing.Point(7, 6)
         Me.lblMsg.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
         Me.lblMsg.Name = "lblMsg"
-        Me.lblMsg.Size = New System.Drawing.Size(641, 36)
+        Me.lblMsg.Size = New System.Drawing.Size(526, 36)
         Me.lblMsg.TabIndex = 12
         Me.lblMsg.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cmdQuery
+        '
+        Me.cmdQuery.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdQuery.Location = New System.Drawing.Point(540, 4)
+        Me.cmdQuery.Name = "cmdQuery"
+        Me.cmdQuery.Size = New System.Drawing.Size(108, 40)
+        Me.cmdQuery.TabIndex = 7
+        Me.cmdQuery.Text = "交易查詢"
+        Me.cmdQuery.UseVisualStyleBackColor = True
         '
         'cmdChgTbl
         '
@@ -191,6 +203,7 @@ Partial Class fmTblInfo
     Friend WithEvents lblMode As System.Windows.Forms.Label
     Friend WithEvents pnlBottom As System.Windows.Forms.Panel
     Friend WithEvents lblMsg As System.Windows.Forms.Label
+    Friend WithEvents cmdQuery As System.Windows.Forms.Button
     Friend WithEvents cmdChgTbl As System.Windows.Forms.Button
     Friend WithEvents cmdMenu As System.Windows.Forms.Button
     Friend WithEvents cmdExit As System.Windows.Forms.Button

@@ -67,6 +67,7 @@ Public Class fmTblInfo
         lblMsg.Text = ""
         cmdChgTbl.Visible = False
         cmdMenu.Visible = False
+        cmdQuery.Visible = False
 
         '設定桌號資訊所顯示的欄位
         msTblInfoFont = "Times New Roman" '暫不使用多語言
@@ -146,6 +147,7 @@ ErrHand:
         mbTableService = True
         lblTitle.Text = _T("桌況", "")
         cmdChgTbl.Visible = True
+        cmdQuery.Visible = True
         cmdMenu.Visible = (gsStartPOS = "Y")
         Exit Sub
 ErrHand:
@@ -159,16 +161,18 @@ ErrHand:
     ''' </summary>
     Public Function ShowTbl(ByRef psAreaNo As String, ByRef psTblNo As String, ByRef psTblName As String) As Boolean
         On Error GoTo ErrHand
-        Dim lbChgTbl As Boolean, lbMenu As Boolean
+        Dim lbChgTbl As Boolean, lbMenu As Boolean, lbQuery As Boolean
 
         ShowTbl = False
         lbChgTbl = cmdChgTbl.Visible
         lbMenu = cmdMenu.Visible
+        lbQuery = cmdQuery.Visible
         mbPickMode = True
         mSelectedTbl = Nothing
         lblTitle.Text = _T("請選擇桌號", "")
         cmdChgTbl.Visible = False
         cmdMenu.Visible = False
+        cmdQuery.Visible = False
         DispArea()
 
         If ShowDialog() <> Windows.Forms.DialogResult.OK Then GoTo ExitPos '沒選擇, 離開
@@ -183,6 +187,7 @@ ExitPos:
         mbPickMode = False
         cmdChgTbl.Visible = lbChgTbl
         cmdMenu.Visible = lbMenu
+        cmdQuery.Visible = lbQuery
         If mbTableService Then lblTitle.Text = _T("桌況", "")
         Exit Function
 ErrHand:
@@ -664,6 +669,29 @@ ExitPos:
         Exit Sub
 ErrHand:
         ErrorProc("fmTblInfo_cmdChgTbl_Click")
+        Resume ExitPos
+    End Sub
+
+    ''' <summary>
+    ''' Today's bills (fmOPQuery), as the POS's 查詢 opens them without table service; with table
+    ''' service a paid bill can be cancelled there (取消帳單), and its table opens again for payment.
+    ''' </summary>
+    Private Sub cmdQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdQuery.Click
+        On Error GoTo ErrHand
+        Dim lsFlag As String = ""
+        Dim frm As New fmOPQuery
+
+        Timer1.Enabled = False
+        frm.ShowForm(lsFlag)
+        frm.Dispose()
+ExitPos:
+        On Error Resume Next
+        DispTblInfo(miAreaNo)
+        miTick = 0
+        Timer1.Enabled = True
+        Exit Sub
+ErrHand:
+        ErrorProc("fmTblInfo_cmdQuery_Click")
         Resume ExitPos
     End Sub
 

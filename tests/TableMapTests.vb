@@ -128,6 +128,54 @@ Public Class TableMapTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CancelBill_FromTheMapsQuery_ReopensThePaidTableForPayment()
+        Dim lsService As String = gsTableService, lsGrpID As String = gGrpID
+        Dim loBefore As Button = Nothing, loAfter As Button = Nothing
+        Try
+            AddTable("M66", 66, "T66", "12:00")
+            goFC.ExecuteP("insert into ocheck (checkno, checkdate, billtime, orderamt, checkamt, cashamt, posid, userid) values (?, ?, ?, ?, ?, ?, ?, ?)",
+                          "T66", gOPDate, "12:00", 250, 250, 250, gPOSID, "ADMIN")
+            gsTableService = "Y" : gGrpID = "ADMIN"
+            TblInfo.Dispose() ' a new map, as the menu's 點餐收銀 opens it
+            TblInfo.SetTableService()
+            ' The map as the main screen: 交易查詢, the paid bill, 取消帳單(重新收款), yes; then leave.
+            Dim loShown = Drive(Sub() TblInfo.ShowDialog(),
+                                Function(f)
+                                    Select Case f.Name
+                                        Case "fmTblInfo"
+                                            loBefore = TableButtons(f)("M66")
+                                            Press(f, "cmdQuery")
+                                            loAfter = TableButtons(f)("M66")
+                                            Press(f, "cmdExit")
+                                        Case "fmOPQuery"
+                                            Dim fg1 = DirectCast(Ctl(f, "fg1"), C1.Win.C1FlexGrid.Classic.C1FlexGridClassic)
+                                            fg1.Row = Enumerable.Range(1, fg1.Rows - 1).First(Function(r) CStr(fg1(r, 3)) = "T66")
+                                            Press(f, "cmdCancelCheck")
+                                        Case Else
+                                            Return False
+                                    End Select
+                                    Return True
+                                End Function)
+            Assert.Contains("帳單號碼:T66確定要將帳單取消嗎?(該桌次可重新收款)", loShown)
+            Assert.Contains("帳單已取消:T66", loShown)
+            ' The bill is cancelled, its order open again, and the map shows the table occupied.
+            Dim rs = goFC.ExecuteP("select delmark, checkamt from ocheck where checkno = 'T66'")
+            Assert.Equal("X", rs(0))
+            Assert.Equal(0D, CDec(rs(1)))
+            Assert.Equal("", goFC.ExecuteP("select checkno from orderh where tblname = 'M66'")(0))
+            Assert.Equal(1, Count("select seqcount from tblinfo where tblname = 'M66'"))
+            Assert.Equal(Free.ToArgb(), loBefore.BackColor.ToArgb())
+            Assert.Equal(Occupied.ToArgb(), loAfter.BackColor.ToArgb())
+            Assert.EndsWith(vbCrLf & "250", loAfter.Text)
+        Finally
+            gsTableService = lsService : gGrpID = lsGrpID
+            TblInfo.Dispose()
+            goFC.ExecuteP("delete from ocheck where checkno = 'T66'")
+            DropTables("M6")
+        End Try
+    End Sub
+
     Private Function PressIt(ByVal f As Form, ByVal psName As String) As Boolean
         Press(f, psName)
         Return True
