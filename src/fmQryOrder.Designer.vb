@@ -144,6 +144,7 @@ Partial Class fmQryOrder
         Me.Name = "fmQryOrder"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "fmQryOrder"
+        Me.TopMost = True
         Me.pnlBottom.ResumeLayout(False)
         Me.pnlTop.ResumeLayout(False)
         CType(Me.fgOrderI, System.ComponentModel.ISupportInitialize).EndInit()
