@@ -209,7 +209,7 @@ Partial Public Class fmAPMenu
             vM.Add(Line)
             GoTo Exit1
         End If
-        fn = AddBackslash(InvE_Dir, "\") & "invdata.txt"
+        fn = AddBackslash(InvE_Dir, "\") & "InvData.txt"
         BNO1 = ""
         Terminal = ""
         MinNO = ""
@@ -224,7 +224,7 @@ Partial Public Class fmAPMenu
             ' Only the first line is read, in the system ANSI code page. The line needs at least
             ' two comma fields. Fewer raises an index error, which goes to ERR1, and the list is
             ' never shown.
-            objFile = New StreamReader(fn, System.Text.Encoding.Default)
+            objFile = New StreamReader(FixPath(fn), System.Text.Encoding.Default)
             Line = objFile.ReadLine()
             objFile.Close()
             Line = Trim(Line)

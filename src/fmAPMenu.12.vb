@@ -167,8 +167,8 @@ ErrHand:
         Pause(1.5)
         DoEvents()
         ' Pending voids are both .del and .txt files in the Void folder.
-        Call CountInvEFile(lDir & "\Void", "del", lVoidCnt)
-        Call CountInvEFile(lDir & "\Void", "txt", lVoidCnt2)
+        Call CountInvEFile(lDir & "\VOID", "del", lVoidCnt)
+        Call CountInvEFile(lDir & "\VOID", "txt", lVoidCnt2)
         lVoidTot = lVoidCnt + lVoidCnt2
         If lVoidTot > 0 Then
             sMsg = "還有" & lVoidTot & "張發票作廢資料未上傳"
