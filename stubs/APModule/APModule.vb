@@ -13,14 +13,14 @@ Module APModule
         Dim lsWorkDir As String
         Dim lsLine As String
         lsName = IO.Path.GetFileName(Reflection.Assembly.GetEntryAssembly().Location)
-        lsWorkDir = GetSetting("SYS", "AP7", "WorkDir", "")
-        If lsWorkDir = "" Then lsWorkDir = Environment.CurrentDirectory
+        lsWorkDir = GetSetting("SYS", "AP7", "WorkDir", "").Replace("\"c, IO.Path.DirectorySeparatorChar)
+        If lsWorkDir = "" OrElse Not IO.Directory.Exists(lsWorkDir) Then lsWorkDir = Environment.CurrentDirectory
         lsLine = Format(Now, "yyyy/MM/dd HH:mm:ss") & " " & lsName
         lsLine = lsLine & " Args=" & Join(Environment.GetCommandLineArgs().Skip(1).ToArray(), " ")
         For Each lsKey As String In {"IDMENUCNTSTR", "IDMENUTITLE", "APID", "GrpID", "UserID"}
             lsLine = lsLine & " " & lsKey & "=" & HidePwd(GetSetting("SYS", "ID", lsKey, ""))
         Next
-        IO.File.AppendAllText(IO.Path.Combine(lsWorkDir.Replace("\"c, IO.Path.DirectorySeparatorChar), "APModule.LOG"), lsLine & vbCrLf)
+        IO.File.AppendAllText(IO.Path.Combine(lsWorkDir, "APModule.LOG"), lsLine & vbCrLf)
         Console.WriteLine(lsLine)
         Return 0
 ErrorProc:

@@ -8,7 +8,7 @@ Module BKPrintInv
 
     Function Main(ByVal paArgs() As String) As Integer
         Dim lsDir As String = Replace(GetSetting("SYS", "AP7", "WorkDir", ""), "\", Path.DirectorySeparatorChar)
-        If lsDir = "" Then lsDir = Environment.CurrentDirectory
+        If lsDir = "" OrElse Not Directory.Exists(lsDir) Then lsDir = Environment.CurrentDirectory
         File.AppendAllText(Path.Combine(lsDir, "BKPrintInv.LOG"), Format(Now, "yyyy/MM/dd HH:mm:ss") & " " & Join(paArgs, " ") & vbCrLf)
         Return 0
     End Function

@@ -11,7 +11,8 @@
 '''   InvPost                  takes the files in ADD\ as uploaded; one the platform refuses goes
 '''                            to ERR\ with the reason in InvPost.err.
 '''   InvPost DU               takes the void (VOID\) and unvoid (UNVOID\) files.
-''' It logs to InvPost.log and InvPost.err in the work folder (registry SYS\AP7\WorkDir).
+''' It logs to InvPost.log and InvPost.err in the work folder (registry SYS\AP7\WorkDir; its current
+''' folder when that one is missing).
 ''' </summary>
 Module InvPost
 
@@ -203,7 +204,7 @@ ErrorProc:
 
     Private Sub WriteTo(ByVal psFile As String, ByVal psText As String)
         Dim lsDir As String = FixPath(GetSetting("SYS", "AP7", "WorkDir", ""))
-        If lsDir = "" Then lsDir = Environment.CurrentDirectory
+        If lsDir = "" OrElse Not Directory.Exists(lsDir) Then lsDir = Environment.CurrentDirectory
         File.AppendAllText(Path.Combine(lsDir, psFile), Format(Now, "yyyy/MM/dd HH:mm:ss") & " " & psText & vbCrLf, moBig5)
     End Sub
 
