@@ -128,11 +128,7 @@ Public Class CTKGatewayTests
             If loPOS IsNot Nothing Then loPOS.Close()
             goFC.ExecuteP("delete from xxcode where codetype = 'PayType' and code = '8'")
             goFC.ExecuteP("delete from vcardlog where remark = 'LPAY'")
-            If lsCheckNo <> "" Then
-                goFC.ExecuteP("delete from orderi where refcheckno = ?", lsCheckNo)
-                goFC.ExecuteP("delete from orderh where checkno = ?", lsCheckNo)
-                goFC.ExecuteP("delete from ocheck where checkno = ?", lsCheckNo)
-            End If
+            DeleteCheck(lsCheckNo)
         End Try
     End Sub
 End Class

@@ -177,11 +177,7 @@ Public Class PosSaleTests
             Assert.Equal(1, DirectCast(Ctl(loPOS, "fgTmp"), C1.Win.C1FlexGrid.Classic.C1FlexGridClassic).Rows)
         Finally
             If loPOS IsNot Nothing Then loPOS.Close()
-            If lsCheckNo <> "" Then
-                goFC.ExecuteP("delete from orderi where refcheckno = ?", lsCheckNo)
-                goFC.ExecuteP("delete from orderh where checkno = ?", lsCheckNo)
-                goFC.ExecuteP("delete from ocheck where checkno = ?", lsCheckNo)
-            End If
+            DeleteCheck(lsCheckNo)
             RestoreSetting("KP", "BillPrinter", lsOldPrinter)
             RestoreSetting("DEVFILE", BillDevice, lsOldDev)
             File.Delete(lsBill)

@@ -42,11 +42,7 @@ Public Class PromoTests
             goFC.ExecuteP("delete from promol2 where promoname like 'T%'")
             goFC.ExecuteP("delete from xxparam where paramid = 'CalcPromo'")
             If Not lbHadType2 Then goFC.ExecuteP("delete from xxparam where paramid = 'CalcPromoType2'")
-            If lsCheckNo <> "" Then
-                goFC.ExecuteP("delete from orderi where refcheckno = ?", lsCheckNo)
-                goFC.ExecuteP("delete from orderh where checkno = ?", lsCheckNo)
-                goFC.ExecuteP("delete from ocheck where checkno = ?", lsCheckNo)
-            End If
+            DeleteCheck(lsCheckNo)
         End Try
     End Sub
 End Class

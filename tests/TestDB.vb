@@ -27,6 +27,14 @@ Public Module TestDB
         mbOpen = True
     End Sub
 
+    ''' <summary>Removes the check psCheckNo that a test's sale saved, with its order ("" = none).</summary>
+    Public Sub DeleteCheck(ByVal psCheckNo As String)
+        If psCheckNo = "" Then Return
+        goFC.ExecuteP("delete from orderi where refcheckno = ?", psCheckNo)
+        goFC.ExecuteP("delete from orderh where checkno = ?", psCheckNo)
+        goFC.ExecuteP("delete from ocheck where checkno = ?", psCheckNo)
+    End Sub
+
     ''' <summary>The program's default instance of form psName (My.Forms.psName), as its own code uses it.</summary>
     Public Function DefaultForm(ByVal psName As String) As Form
         Dim loMy As Type = GetType(FitsConnection).Assembly.GetType("VELROREN.My.MyProject")
