@@ -642,6 +642,22 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
+    ''' Grows the message dialog poForm with its text, up to the screen: poLabel takes the text's
+    ''' height (at least piMinHeight), and the buttons under it and the window follow.
+    ''' </summary>
+    Public Sub FitMsgToText(ByVal poForm As Form, ByVal poLabel As Label, ByVal piMinHeight As Integer)
+        Dim liBelow As Integer = poForm.ClientSize.Height - poLabel.Bottom
+        Dim liMax As Integer = Screen.PrimaryScreen.WorkingArea.Height - (poForm.Height - poForm.ClientSize.Height) - poLabel.Top - liBelow
+        Dim liText As Integer = TextRenderer.MeasureText(poLabel.Text, poLabel.Font, New Size(poLabel.ClientSize.Width, 0), TextFormatFlags.WordBreak).Height + 8
+        Dim liGrow As Integer = Math.Min(Math.Max(piMinHeight, liText), liMax) - poLabel.Height
+        For Each c As Control In poForm.Controls
+            If c IsNot poLabel AndAlso c.Top >= poLabel.Bottom Then c.Top += liGrow
+        Next
+        poLabel.Height += liGrow
+        poForm.ClientSize = New Size(poForm.ClientSize.Width, poForm.ClientSize.Height + liGrow)
+    End Sub
+
+    ''' <summary>
     ''' Keeps poForm on the primary screen; the customer display forms take the second one.
     ''' </summary>
     Public Sub SetDispPM(ByVal poForm As Form)

@@ -1993,6 +1993,7 @@ PROC_ERR:
                         WriteAPLog(App.EXEName, _T("快一點核銷後寫入VcarLog 失敗"), fmAP03.lblVipNo.Text + "\" + sCouponCode + ":" + sCTK_Reply(0))
 
                     End If
+                    HIQbm_MilkCouponRedeem = True
 
                 Case Else
                     sMsg = vbCrLf & _T("優惠券券號 : ") & sCouponCode & vbCrLf & vbCrLf
@@ -2006,8 +2007,6 @@ PROC_ERR:
             End Select
 
         End If
-
-        HIQbm_MilkCouponRedeem = True
 
 PROC_EXIT:
         On Error Resume Next

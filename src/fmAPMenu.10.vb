@@ -318,9 +318,9 @@ ErrProc:
         ' D: is used when present, otherwise C:. Clearing uses the same rule, so both find the
         ' same folder.
         xDir = "D:\"
-        If Not IO.Directory.Exists(xDir) Then xDir = "C:\"
+        If Not IO.Directory.Exists(FixPath(xDir)) Then xDir = "C:\"
         xUIPath = xDir & "InvE"
-        If Not IO.Directory.Exists(xUIPath) Then
+        If Not IO.Directory.Exists(FixPath(xUIPath)) Then
             If Not MakeDirPath(xUIPath) Then
                 sMsg = _T("無法建立資料夾:") & xUIPath
                 frmMsg.ShowMsg(sMsg, "")
@@ -330,7 +330,7 @@ ErrProc:
             ' An old InvE is renamed with a minute stamp so INIT starts from an empty folder. A
             ' second run in the same minute finds that name taken, and the error handler ends the
             ' setup.
-            My.Computer.FileSystem.RenameDirectory(xUIPath, "InvE_" & FormatFS(Date.Now, "yyyyMMddHHmm"))
+            My.Computer.FileSystem.RenameDirectory(FixPath(xUIPath), "InvE_" & FormatFS(Date.Now, "yyyyMMddHHmm"))
             If Not MakeDirPath(xUIPath) Then
                 sMsg = _T("無法建立資料夾:") & xUIPath
                 frmMsg.ShowMsg(sMsg, "")
@@ -479,16 +479,16 @@ ErrProc:
         WriteAPLog(App.EXEName, "InvE", sMsg)
 
         xDir = "D:\"
-        If Not IO.Directory.Exists(xDir) Then xDir = "C:\"
+        If Not IO.Directory.Exists(FixPath(xDir)) Then xDir = "C:\"
         sStep = "03"
         sOld = xDir & "InvE"
-        If IO.Directory.Exists(sOld) Then
+        If IO.Directory.Exists(FixPath(sOld)) Then
             sStep = "04"
             sMsg = "是否要將InvE資料夾改名?"
             If frmSure.ShowMsg(sMsg, "") Then
                 WriteLog("InvE_" & FormatFS(Date.Now, "yyMMddhhmmss"))
                 ' The old folder is moved aside, not deleted, so its data stays on disk.
-                System.IO.Directory.Move(sOld, xDir & "\InvE_" & FormatFS(Date.Now, "yyMMddhhmmss"))
+                System.IO.Directory.Move(FixPath(sOld), FixPath(xDir & "\InvE_" & FormatFS(Date.Now, "yyMMddhhmmss")))
             End If
         End If
         sStep = "05"

@@ -130,7 +130,7 @@ ErrHandler:
             If sAK.Length < 3 Then Continue Do
             ' SYS holds the IDs cmdAP220_Click hands to the companion program, so those values are
             ' never taken from a file.
-            If sAK(0) = "SYS" Then Continue Do
+            If UCase(sAK(0)) = "SYS" Then Continue Do
             'Put Reg
             On Error Resume Next
             ' Removing the single key may raise when it does not exist, so errors are ignored for

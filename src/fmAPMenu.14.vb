@@ -322,9 +322,9 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         ' The log is opened unconditionally, and the .Err file only when it exists.
-        OpenTxtFile("C:\APClient\InvPost.log")
-        If FileExists("C:\APClient\InvPost.Err") Then
-            OpenTxtFile("C:\APClient\InvPost.Err")
+        OpenTxtFile(gWorkDir & "\InvPost.log")
+        If FileExists(gWorkDir & "\InvPost.err") Then
+            OpenTxtFile(gWorkDir & "\InvPost.err")
         End If
 
 ExitProc:

@@ -1141,6 +1141,111 @@ ErrHandler:
     End Sub
 
     ''' <summary>
+    ''' cmdAddAmt_Click on the card's points (Cust.TPoint) instead of its balance.
+    ''' </summary>
+    Private Sub cmdAddPoint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddPoint.Click
+        PointTxn(TXNTYPE_ADDPOINT, ValFS(txtAddPoint.Text), cmdAddPoint)
+    End Sub
+
+    ''' <summary>
+    ''' cmdDeduct_Click on the card's points; a deduction larger than the card's points is refused.
+    ''' </summary>
+    Private Sub cmdDeductPoint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeductPoint.Click
+        PointTxn(TXNTYPE_DEDUCTPOINT, ValFS(txtDeductPoint.Text), cmdDeductPoint)
+    End Sub
+
+    ''' <summary>
+    ''' Adds (TXNTYPE_ADDPOINT) or deducts piTxnPoint points on the card read from the keypad: log,
+    ''' print, then update, as cmdAddAmt_Click. Deductions are logged as negative points.
+    ''' </summary>
+    Private Sub PointTxn(ByVal psTxnType As String, ByVal piTxnPoint As Integer, ByVal poButton As Button)
+        On Error GoTo ErrHandler
+
+        Dim vMsg As String
+        Dim o As VCardLog
+        Dim vTBonusAmt As Decimal
+        Dim vTPoint As Integer
+        Dim vNewPoint As Integer
+        Dim vCustNo As String = ""
+        Dim bAdd As Boolean = (psTxnType = TXNTYPE_ADDPOINT)
+
+        If moCntCust Is Nothing Then
+            vMsg = "沒有連接到會員資料庫,無法" & psTxnType
+            frmMsg.ShowMsg(vMsg)
+            GoTo ErrExit
+        End If
+
+        If piTxnPoint <= 0 Then
+            vMsg = psTxnType & "點數不可以小於或等於零"
+            frmMsg.ShowMsg(vMsg, "")
+            GoTo ErrExit
+        End If
+
+        If GetCustNo(vCustNo, vTBonusAmt, vTPoint) = False Then
+            vMsg = "讀卡錯誤:" & vCustNo
+            frmMsg.ShowMsg(vMsg, "")
+            GoTo ErrExit
+        End If
+
+        If Not bAdd AndAlso vTPoint < piTxnPoint Then
+            vMsg = "此張卡的點數不足" & vbCrLf
+            vMsg += "目前點數為" & vTPoint & "點"
+            frmMsg.ShowMsg(vMsg, "")
+            GoTo ErrExit
+        End If
+
+        ' Hidden against a double tap and restored at ErrExit.
+        poButton.Visible = False
+        vNewPoint = vTPoint + If(bAdd, piTxnPoint, -piTxnPoint)
+
+        o = New VCardLog
+        o.CardNo = vCustNo
+        o.POSID = gPOSID
+        o.RefCheckNo = txtOrderPID.Text
+        o.Remark = "餘額:" & vTBonusAmt & ",點數:" & vNewPoint
+        o.TxnAmt = 0
+        o.TxnDate = gOPDate
+        o.TxnDept = gStoreID
+        o.TxnPoint = vNewPoint - vTPoint
+        o.TxnType = psTxnType
+        o.UserID = gUserID
+        If o.AddNew(moCntCust) = False Then
+            vMsg = "寫入交易記錄檔失敗"
+            DisplblMsg(lblMsg, vMsg)
+        Else
+            CardNo = o.CardNo
+            If LogRNo = 0 Then
+                LogRNo = o.RNo
+            End If
+
+            If chkPrintIC.Checked Then
+                PrintICTxn(vCustNo, psTxnType, False, piTxnPoint, vNewPoint, txtOrderPID.Text)
+            End If
+            moCntCust.ExecuteP("update cust set TPoint = ? where custno = ?", vNewPoint, vCustNo)
+
+            vMsg = "成功自卡片上" & psTxnType & piTxnPoint & "點" & vbCrLf & vbCrLf
+            vMsg += psTxnType & "前點數為" & vTPoint & "點" & vbCrLf & vbCrLf
+            vMsg += "目前點數為" & vNewPoint & "點" & vbCrLf
+            frmMsg.ShowMsg(vMsg, "")
+
+            mbOK = True
+            Me.Hide()
+        End If
+ErrExit:
+        On Error Resume Next
+        If mbOK = True Then
+            WriteLog(gPOSID & ":" & psTxnType & "作業成功，卡號:" & vCustNo & "前" & vTPoint & "-後" & vNewPoint)
+        End If
+        poButton.Visible = True
+        Exit Sub
+
+ErrHandler:
+        ErrorProc("fmDeduct_PointTxn")
+        GoTo ErrExit
+        Resume Next
+    End Sub
+
+    ''' <summary>
     ''' Issues a card of type "IC". The amount, point and old-card arguments are Object variables
     ''' that are never assigned, so under Option Strict Off they pass Nothing. That converts to 0,
     ''' so the new card starts with balance 0, points 0 and a log amount of 0.
@@ -1205,7 +1310,7 @@ ErrHandler:
     ''' the input is empty, or no Cust row matches. Unlike cmdReadCard_Click, the input is not
     ''' trimmed.
     ''' </summary>
-    Private Function GetCustNo(ByRef psCustNo As String, ByRef piTBonusAmt As Decimal) As Boolean
+    Private Function GetCustNo(ByRef psCustNo As String, ByRef piTBonusAmt As Decimal, Optional ByRef piTPoint As Integer = 0) As Boolean
         Dim bOK As Boolean = False
 
         On Error GoTo ErrHandler
@@ -1223,6 +1328,7 @@ ErrHandler:
         If RS.EOF = True Then GoTo ErrExit
 
         piTBonusAmt = ValFS(RS("TBonusAmt") & "")
+        piTPoint = ValFS(RS("TPoint") & "")
 
         bOK = True
 

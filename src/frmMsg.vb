@@ -39,6 +39,7 @@ ErrorHandler:
         mbOK = False
         Timer1.Enabled = mnSeconds > 0
         If Me.Visible Then Me.Hide()
+        FitMsgToText(Me, lblMsg, 190)
         Me.ShowDialog()
         Timer1.Enabled = False
     End Sub

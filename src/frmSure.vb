@@ -26,6 +26,7 @@ Public Class frmSure
         Me.ActiveControl = CType(Me.AcceptButton, Control)
         mbYes = False
         If Me.Visible Then Me.Hide()
+        FitMsgToText(Me, lblMsg, 190)
         Me.ShowDialog()
         ShowMsg = mbYes
         Exit Function

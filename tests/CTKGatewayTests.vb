@@ -80,6 +80,41 @@ Public Class CTKGatewayTests
         End Try
     End Sub
 
+    ' The MILK coupon MK3001 (one use) for member V0002: redeemed once with its +49/−49 pair of
+    ' lines, refused the second time with no line added.
+    <Fact>
+    Public Sub MilkCoupon_RedeemedOnce_RefusedTheSecondTimeWithNoLine()
+        Dim loPOS As Form = Nothing
+        Dim lsOldApp As String = gvCustApp
+        gvCustApp = "MILK"
+        goFC.ExecuteP("insert into menuitem (typeno, itemno, itemname, itemcode, price1) values (1, 93, '米哥APP兌換券', 'T093', 0)")
+        Try
+            loPOS = OpenPOS("A1")
+            Dim loGrid = DirectCast(Ctl(loPOS, "fgTmp"), C1.Win.C1FlexGrid.Classic.C1FlexGridClassic)
+            Dim liRows As Integer = loGrid.Rows
+            ' The member's code, then the coupon's, on the two keypads.
+            Dim Redeem = Function()
+                             Dim loKeys As New Queue(Of String)({"V0002", "MK3001"})
+                             Return Drive(Sub() RingUp(loPOS, "米哥APP兌換券"), Function(f) f.Name = "frmANumKey" AndAlso TypeIn(f, "請輸入", loKeys.Dequeue()))
+                         End Function
+            Dim loShown = Redeem()
+            Assert.Contains(loShown, Function(s) s.Contains("核銷成功"))
+            Assert.Equal(liRows + 2, loGrid.Rows)
+
+            loShown = Redeem()
+            Assert.Contains(loShown, Function(s) s.Contains("核銷失敗") And s.Contains("depleted"))
+            Assert.Contains(loShown, Function(s) s.Contains("快一點票券核對失敗"))
+            Assert.Equal(liRows + 2, loGrid.Rows)
+        Finally
+            gvCustApp = lsOldApp
+            If loPOS IsNot Nothing Then loPOS.Close()
+            goFC.ExecuteP("delete from menuitem where itemcode = 'T093'")
+            goFC.ExecuteP("delete from vcardlog where cardno = 'MK3001'")
+            goFC.ExecuteP("delete from orderh where orderpid in (select orderpid from orderi where itemname = '快一點吐司兌換券')")
+            goFC.ExecuteP("delete from orderi where orderpid not in (select orderpid from orderh)")
+        End Try
+    End Sub
+
     ' 結帳 with the whole bill on the LINEPAY pay type (slot 8); returns the texts shown.
     Private Function PayByLinePay(ByVal poPOS As Form) As List(Of String)
         RingUp(poPOS, "炒飯")

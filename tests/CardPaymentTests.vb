@@ -161,6 +161,57 @@ Public Class CardPaymentTests
         End Try
     End Sub
 
+    ' The POS's DoICCard(psTxnType, table, 0, piPoint, …) with BatchKey XX (fmDeduct online), as its
+    ' ICP+/ICP- items call it: fmDeduct's page is answered with psButton (then 結束 when it stays
+    ' open) and the keypad with card psCard. Returns the card number DoICCard hands back, Nothing when
+    ' it fails; poShown gets the texts shown.
+    Private Function ICCard(ByVal poPOS As Form, ByVal psTxnType As String, ByVal piPoint As Integer, ByVal psButton As String,
+                            ByVal psCard As String, ByRef poShown As List(Of String)) As String
+        Dim loArgs() As Object = {psTxnType, "A1", 0D, piPoint, "", 0, 0D}
+        Dim liTaps As Integer = 0
+        poShown = Drive(Sub() loArgs(0) = poPOS.GetType().GetMethod("DoICCard", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(poPOS, loArgs),
+                        Function(f)
+                            If f.Name = "frmANumKey" Then Ctl(f, "txtInput").Text = psCard
+                            If f.Name <> "fmDeduct" Then Return False
+                            Ctl(f, "txtNewCardNo").Text = psCard
+                            liTaps += 1
+                            Press(f, If(liTaps = 1, psButton, "cmdExit"))
+                            Return True
+                        End Function)
+        Return If(CBool(loArgs(0)), CStr(loArgs(4)), Nothing)
+    End Function
+
+    ' A card issued through fmDeduct gets 10 points (ICP+ 10), then 5 off (ICP- 5); 50 more off is
+    ' refused with its message and moves nothing.
+    <Fact>
+    Public Sub ICCardPoints_AddedThenDeducted_DeductionOverThePointsRefused()
+        Const Card As String = "IC880001"
+        Dim loPOS As Form = Nothing
+        Dim lsOldKey As String = gsBatchKey
+        Dim loShown As List(Of String) = Nothing
+        gsBatchKey = "XX"
+        Try
+            loPOS = OpenPOS("A1")
+            Assert.Equal("", ICCard(loPOS, "IsuCard", 0, "cmdIsuCard", Card, loShown))
+            Assert.Equal(Card, ICCard(loPOS, "AddPoint", 10, "cmdAddPoint", Card, loShown))
+            Assert.Equal(Card, ICCard(loPOS, "DPoint", 5, "cmdDeductPoint", Card, loShown))
+            Assert.Contains(loShown, Function(s) s.Contains("扣點前點數為10點") And s.Contains("目前點數為5點"))
+            Assert.Equal(5, Count("select tpoint from cust where custno = ?", Card))
+            Assert.Equal(2, Count("select count(*) from vcardlog where cardno = ? and txntype in ('加點', '扣點')", Card))
+            Assert.Equal(5, Count("select sum(txnpoint) from vcardlog where cardno = ?", Card))
+
+            Assert.Null(ICCard(loPOS, "DPoint", 50, "cmdDeductPoint", Card, loShown))
+            Assert.Contains(loShown, Function(s) s.Contains("此張卡的點數不足"))
+            Assert.Equal(5, Count("select tpoint from cust where custno = ?", Card))
+            Assert.Equal(3, Count("select count(*) from vcardlog where cardno = ?", Card))
+        Finally
+            gsBatchKey = lsOldKey
+            If loPOS IsNot Nothing Then loPOS.Close()
+            goFC.ExecuteP("delete from vcardlog where cardno = ?", Card)
+            goFC.ExecuteP("delete from cust where custno = ?", Card)
+        End Try
+    End Sub
+
     Private Function Tap(ByVal f As Form, ByVal psButton As String) As Boolean
         Press(f, psButton)
         Return True
