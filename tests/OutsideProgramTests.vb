@@ -10,6 +10,15 @@ Public Class OutsideProgramTests
         TestDB.Open()
     End Sub
 
+    ' Waits up to 20 seconds for pfDone.
+    Private Shared Function WaitFor(ByVal pfDone As Func(Of Boolean)) As Boolean
+        For i As Integer = 1 To 100
+            If pfDone() Then Return True
+            Threading.Thread.Sleep(200)
+        Next
+        Return False
+    End Function
+
     ' Raises the Click of a button on a form that is not shown (PerformClick needs it visible).
     Private Shared Sub ClickHidden(ByVal poButton As Button)
         GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(poButton, {EventArgs.Empty})
@@ -145,6 +154,49 @@ Public Class OutsideProgramTests
             File.Delete(lsLocal)
             File.Delete(lsLocal & ".BAK")
             Directory.Delete(lsDir, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The kitchen-print service BKKPortSrv.exe, started as by hand, on an order that the POS saves
+    ''' for outlet P9 (炒飯 of kitchen type 9): with the outlet's printer unmapped the day's KP_ERR
+    ''' file names it and the lines wait; once AP7\DEVFILE maps the printer, the next round
+    ''' appends the slips there and gives the lines their KPMark and KSMark.
+    ''' </summary>
+    <Fact>
+    Public Sub KitchenPrintService_PrintsTheOrder_OnceItsPrinterIsMapped()
+        Dim lsSlip As String = Path.Combine(gWorkDir, "kp9-" & Format(Now, "HHmmssfff") & ".prn")
+        Dim lsErr As String = Path.Combine(App.Path, FixPath("C:\BK35\EXE\KP_ERR_" & gvNoByDate & ".TXT"))
+        Dim lsOldErr As String = If(File.Exists(lsErr), File.ReadAllText(lsErr), Nothing)
+        Dim lsKPType As String = goFC.ExecuteP("select kptype from menuitem where itemname = '炒飯'")(0) & ""
+        Dim loPOS As Form = Nothing, lsCheckNo As String = ""
+        Dim lsWaiting As String = "select count(*) from orderi where kport = 'P9' and kpmark = ''"
+        goFC.ExecuteP("insert into kport (kport, kporttype, kportname, printlist, printitem) values ('P9', 'EPSONTM', 'KP9', 'Y', 'Y')")
+        goFC.ExecuteP("update menuitem set kptype = '9' where itemname = '炒飯'")
+        Dim loSrv As Process = Process.Start("mono", """" & Path.Combine(App.Path, "BKKPortSrv.exe") & """")
+        Try
+            loPOS = OpenPOS("A1")
+            RingUp(loPOS, "炒飯")
+            Drive(Sub() DirectCast(Ctl(loPOS, "cmdCashCheck"), Button).PerformClick(), Function(f) KeyIn(f, "200") OrElse PickTable(f, "A1"))
+            lsCheckNo = goFC.ExecuteP("select refcheckno from orderi where kport = 'P9'")(0) & ""
+            Assert.True(WaitFor(Function() File.Exists(lsErr) AndAlso File.ReadAllText(lsErr).Contains("送廚出口:P9 印表機:KP9 無法出單")))
+            Assert.Equal(1, Count(lsWaiting))
+
+            SaveSetting("AP7", "DEVFILE", "KP9", lsSlip)
+            Assert.True(WaitFor(Function() Count(lsWaiting) = 0))
+            Dim rs = goFC.ExecuteP("select * from orderi where kport = 'P9'")
+            Dim lsText As String = File.ReadAllText(lsSlip, Text.Encoding.GetEncoding(950))
+            Assert.Contains("[出菜單] P9" & vbCrLf & "A1" & vbCrLf & "單號: " & rs("OrderPID") & "  " & rs("KPMark"), lsText)
+            Assert.Contains("P9  " & rs("KSMark") & vbCrLf & "A1" & vbCrLf & "炒飯 x1", lsText)
+        Finally
+            If Not loSrv.HasExited Then loSrv.Kill()
+            If loPOS IsNot Nothing Then loPOS.Close()
+            DeleteCheck(lsCheckNo)
+            goFC.ExecuteP("delete from kport where kport = 'P9'")
+            goFC.ExecuteP("update menuitem set kptype = ? where itemname = '炒飯'", lsKPType)
+            If GetSetting("AP7", "DEVFILE", "KP9", "") <> "" Then DeleteSetting("AP7", "DEVFILE", "KP9")
+            File.Delete(lsSlip)
+            If lsOldErr Is Nothing Then File.Delete(lsErr) Else File.WriteAllText(lsErr, lsOldErr)
         End Try
     End Sub
 End Class
