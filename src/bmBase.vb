@@ -648,7 +648,7 @@ ErrorHandler:
     Public Sub FitMsgToText(ByVal poForm As Form, ByVal poLabel As Label, ByVal piMinHeight As Integer)
         Dim liBelow As Integer = poForm.ClientSize.Height - poLabel.Bottom
         Dim liMax As Integer = Screen.PrimaryScreen.WorkingArea.Height - (poForm.Height - poForm.ClientSize.Height) - poLabel.Top - liBelow
-        Dim liText As Integer = TextRenderer.MeasureText(poLabel.Text, poLabel.Font, New Size(poLabel.ClientSize.Width, 0), TextFormatFlags.WordBreak).Height + 8
+        Dim liText As Integer = TextRenderer.MeasureText(poLabel.Text, poLabel.Font, New Size(poLabel.ClientSize.Width, 0), TextFormatFlags.WordBreak).Height + 16
         Dim liGrow As Integer = Math.Min(Math.Max(piMinHeight, liText), liMax) - poLabel.Height
         For Each c As Control In poForm.Controls
             If c IsNot poLabel AndAlso c.Top >= poLabel.Bottom Then c.Top += liGrow
