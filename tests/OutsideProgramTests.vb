@@ -19,11 +19,6 @@ Public Class OutsideProgramTests
         Return False
     End Function
 
-    ' Raises the Click of a button on a form that is not shown (PerformClick needs it visible).
-    Private Shared Sub ClickHidden(ByVal poButton As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(poButton, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>
     ''' 桌號區別設定 on the menu as ADMIN: the seeded right enables it, MenuProc starts the module
     ''' AP101.exe from the program folder, lists it in fgProc, and the module finds the SYS\ID

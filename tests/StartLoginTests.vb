@@ -43,11 +43,6 @@ Public Class StartLoginTests
         End If
     End Sub
 
-    ' Raises the Click of a button on a form that is not shown (PerformClick needs it visible).
-    Private Shared Sub ClickHidden(ByVal poButton As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(poButton, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>
     ''' Runs pAction while a timer answers the login dialog with the "user|password" pairs of
     ''' paTries in turn (OK each time), then Cancel; each other dialog shown on the way is
