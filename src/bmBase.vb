@@ -924,6 +924,9 @@ ErrorHandler:
         For Each loProc As Process In Process.GetProcesses()
             Try
                 If String.Compare(loProc.ProcessName, lsName, True) = 0 Then Return True
+                ' Under Mono every .exe runs as "mono"; its file name is only in the command line.
+                Dim lsCmdLine As String = "/proc/" & loProc.Id & "/cmdline"
+                If File.Exists(lsCmdLine) AndAlso File.ReadAllText(lsCmdLine).Split(Chr(0)).Any(Function(s) String.Compare(Path.GetFileName(s), lsName & ".exe", True) = 0) Then Return True
             Catch ex As Exception
                 ' The process ended while the list was read.
             End Try

@@ -1899,8 +1899,7 @@ PROC_ERR:
 
     ''' <summary>
     ''' Queries the member, then asks for the coupon code and redeems it. psCouponCode receives the
-    ''' member query reply, not the scanned coupon. Returns False only when the member query fails
-    ''' or the input is cancelled; a failed or non-redeemed coupon still returns True.
+    ''' member query reply, not the scanned coupon. Returns True only when the coupon is redeemed.
     ''' </summary>
     Public Function HIQbm_MilkCouponRedeem(ByRef psCouponCode As String, ByRef psVipNo As String) As Boolean
         Dim sCouponCode As String

@@ -176,6 +176,13 @@ Public Class OutsideProgramTests
             lsCheckNo = goFC.ExecuteP("select refcheckno from orderi where kport = 'P9'")(0) & ""
             Assert.True(WaitFor(Function() File.Exists(lsErr) AndAlso File.ReadAllText(lsErr).Contains("送廚出口:P9 印表機:KP9 無法出單")))
             Assert.Equal(1, Count(lsWaiting))
+            Dim lsService As String = ""
+            Drive(Sub() ClickHidden(Ctl(loPOS, "lblTitle")),
+                  Function(f)
+                      If f.Name = "fmKPQuery" Then lsService = Ctl(f, "lblBKKPortSrv").Text
+                      Return False
+                  End Function)
+            Assert.Equal("本機不負責執行[送廚印表服務], 但送廚服務程式卻被開啟了??", lsService)
 
             SaveSetting("AP7", "DEVFILE", "KP9", lsSlip)
             Assert.True(WaitFor(Function() Count(lsWaiting) = 0))

@@ -17,6 +17,7 @@ Public Module TestDB
         InitGlobal("AP7.ini", "")
         gIDMENUCNTSTR = getIni("PARAM", "GCNTMENU")
         gCntStr = getIni("PARAM", "GCNT")
+        gBK35EXEPATH = "C:\BK35\EXE" ' as the start sets it for an ini with GCNT
         Dim loMenu As ADODB.Connection = Nothing
         Assert.True(ConnectADO(gIDMENUCNTSTR, loMenu, 10))
         goFC_IDMENU = New FitsConnection(loMenu, gIDMENUCNTSTR)
