@@ -60,8 +60,8 @@ Public Module PosDrive
     End Sub
 
     ''' <summary>Raises the Click of a label, or of a button on a form that is not shown (PerformClick needs it visible).</summary>
-    Public Sub ClickHidden(ByVal poButton As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(poButton, {EventArgs.Empty})
+    Public Sub ClickHidden(ByVal poControl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(poControl, {EventArgs.Empty})
     End Sub
 
     ''' <summary>Types psValue on the keypad (frmNumKey) with its own keys and presses OK.</summary>
