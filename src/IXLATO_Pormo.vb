@@ -852,6 +852,7 @@ EP:
         Dim liItemPromoAmt As Decimal
         Dim liGIFT3Amt As Decimal
         Dim liPROMOAmt As Decimal
+        Dim ldMergeBulkAmt As Decimal
 
         ' Each column map must match the field order writeDO builds for the same mode, above all
         ' the "PD" marker in miTypeNoCol and the negative price in miPriceCol.
@@ -1051,7 +1052,8 @@ EP:
             ' The tier is picked on the total less the merge item discounts. The percentage is
             ' applied only to the total less the full amount of every group that earned a
             ' discount, so those items are not discounted a second time.
-            liGIFT3Amt += loBulkPromo.CalcDiscount(lvDiffAmt - liGIFT3Amt, lvDiffAmt - lvDiffPrice)
+            ldMergeBulkAmt = loBulkPromo.CalcDiscount(lvDiffAmt - liGIFT3Amt, lvDiffAmt - lvDiffPrice)
+            liGIFT3Amt += ldMergeBulkAmt
         End If
 
         ' Ties go to the bulk discount alone. Otherwise the combined set wins. Example: eligible
@@ -1078,9 +1080,8 @@ EP:
             Next
 
             If loBulkPromo IsNot Nothing Then
-                ' The arguments are the same as above, so this equals the bulk share already added
-                ' to liGIFT3Amt.
-                liPROMOAmt = loBulkPromo.CalcDiscount(lvDiffAmt - liGIFT3Amt, lvDiffAmt - lvDiffPrice)
+                ' This is the bulk share already added to liGIFT3Amt.
+                liPROMOAmt = ldMergeBulkAmt
 
                 If liPROMOAmt > 0D Then
                     writeDO(loFG, loBulkPromo.PromoName, liPROMOAmt, 1)
