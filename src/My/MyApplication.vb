@@ -167,7 +167,7 @@ Partial Friend Class MyApplication
             rc = ConnectADO(gIDMENUCNTSTR, gCntIDMENU, 10)
         End If
         If rc = False Then
-            vMsg = _T("IDMENU連線錯誤: ", "") & gIDMENUCNTSTR
+            vMsg = _T("IDMENU連線錯誤: ", "") & HidePwd(gIDMENUCNTSTR)
             WriteLog(HidePwd(vMsg))
             frmMsg.ShowMsg(vMsg, "", False)
             End
@@ -177,7 +177,7 @@ Partial Friend Class MyApplication
         End If
 
         If ConnectADO(gCntStr, gCnt, 10) = False Then
-            vMsg = _T("連線BKSQL失敗!", "") & vbCrLf & gCntStr & vbCrLf
+            vMsg = _T("連線BKSQL失敗!", "") & vbCrLf & HidePwd(gCntStr) & vbCrLf
             frmMsg.ShowMsg(vMsg, "", False)
             End
         Else
