@@ -633,9 +633,7 @@ PROC_ERR:
                                 " and typeno = '989' and QTY <> '0' "
         vRS = goFC.Execute()
         If vRS.EOF Then
-            MsgBox(1)
         Else
-            MsgBox(2)
             sMessage = "已經有全館折扣類的票券, 無法重複使用"
             frmMsg.ShowMsg(sMessage)
             Exit Function
@@ -1647,6 +1645,10 @@ PROC_ERR:
                     ' Points-exchange rows are added up as qty × price and reversed once after the
                     ' loop. For example, 2 × 50 plus 1 × 30 gives 130, sent as -130. Continue Do
                     ' skips the ServType check for these rows.
+                    If vRS("remark") = "作廢取消" Then
+                        vRS.MoveNext()
+                        Continue Do
+                    End If
                     iPointCancel += ValFS(vRS("qty")) * ValFS(vRS("price"))
                     vRS.MoveNext()
                     Continue Do
@@ -1680,6 +1682,8 @@ PROC_ERR:
                 ' whose VCardLog rows the UPDATE step relabels.
                 If Not HIQbm_PointADD(aa, psRMMTID, "Hi-QPoint001", iPointCancel, "2099/12/13 23:59:59", psRMMTID, gUCTK, "-", "沖正", ggl_TxnId) Then
                     HIQbarcode = False
+                Else
+                    goFC.ExecuteP("UPDATE ORDERI set Remark = '作廢取消' WHERE RefCheckNo = ? AND ItemName = '健康幣兌換' AND (Remark IS NULL OR Remark <> '操作取消')", sCheckNo)
                 End If
 
             End If
