@@ -58,7 +58,7 @@ L0:
         Exit Function
 L1:
         Call ErrorProc("bmTKPoint_ConnectHost")
-        Resume Next
+        Resume L0
     End Function
 
     ''' <summary>
@@ -110,7 +110,7 @@ L0:
         Exit Function
 L1:
         Call ErrorProc("bmTKPoint_TKPointVoid")
-        Resume Next
+        Resume L0
     End Function
 
     ''' <summary>
@@ -226,10 +226,11 @@ L1:
             vMsg = _T("會員號碼:", "") & vVIPPointI.VIPNo & "-" & _T("異動點數:", "") & vVIPPointI.Point
             WriteLog(vItem & ": VIPPointI新增失敗" & vMsg)
             Call WriteAPLog(App.EXEName, vItem, "VIPPointI新增失敗" & vMsg, Nothing)
+            Exit Function
         End If
 
-        ' This writes an absolute balance computed from the value read above.
-        vSQL = "Update Cust Set TPoint = " & (vTPoint + vPoint)
+        ' This relative update adds to whatever balance is stored at the moment it runs.
+        vSQL = "Update Cust Set TPoint = TPoint + " & vPoint
         vSQL = vSQL & " , UpdDate = " & moFC.GetDateString
         vSQL = vSQL & " Where CustNo = " & QuotStr(psCustNo, False)
         moFC.Execute(vSQL, 0)
@@ -243,6 +244,6 @@ L0:
         Exit Function
 L1:
         Call ErrorProc("bmTKPoint_TKCardDeduct")
-        Resume Next
+        Resume L0
     End Function
 End Module
