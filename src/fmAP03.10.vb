@@ -97,7 +97,7 @@ gotData:
                     ' Rounds half up to a whole amount for non-negative totals; 1.25 × 30 = 37.5
                     ' becomes 38, and 0.011 × 120 = 1.32 becomes 1.
                     pdPrice = Int(vPrice + 0.5)
-                    psItemNote = Trim(sWeight) & sPriceCap
+                    psItemNote = Trim(CStr(vWeight)) & sPriceCap
                     My.Computer.Audio.PlaySystemSound(System.Media.SystemSounds.Beep)
                 End If
             Case "XMU"
@@ -265,11 +265,10 @@ gotData:
                     sRecv = Replace(sRecv, vbCrLf, "")
                     iPos2 = InStr(sRecv, "+")
                     iPos1 = InStr(sRecv, "g")
-                    ' Once a frame is matched, sData2 is cleared again unless the same frame
-                    ' repeats. So leaving here, or on a frame with "+" but no "g", always ends in
-                    ' the time-out path below.
+                    ' When a "g" comes before the first "+", the "g" after that "+" is used. A
+                    ' frame is kept only when the same frame arrives twice in a row.
                     If iPos2 > iPos1 Then
-                        Exit For
+                        iPos1 = InStr(iPos2, sRecv, "g")
                     End If
                     If iPos2 > 0 And iPos1 > 0 Then
                         sData2 = sRecv
@@ -323,9 +322,8 @@ gotData:
                     sRecv = Replace(sRecv, vbLf, "")
                     sRecv = Replace(sRecv, vbCr, "")
                     sData2 = sRecv
-                    ' sData3 starts empty, so an empty first read counts as a repeat. That ends
-                    ' polling at once and falls into the time-out path.
-                    If sData2 = sData3 Then
+                    ' Polling stops only when the same non-empty reading arrives twice in a row.
+                    If sData2 <> "" And sData2 = sData3 Then
                         Exit For
                     End If
                     sData3 = sData2
