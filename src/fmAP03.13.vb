@@ -358,10 +358,11 @@ errProc:
                 If FileExists(vsImgFile) = True Then
                     mItemButtonList(vRowNo).TextAlign = ContentAlignment.BottomCenter
                     mItemButtonList(vRowNo).BackgroundImageLayout = ImageLayout.Stretch
+                    ReleaseItemImage(mItemButtonList(vRowNo))
                     mItemButtonList(vRowNo).BackgroundImage = System.Drawing.Image.FromFile(vsImgFile)
                     vbDispItem = True
                 Else
-                    mItemButtonList(vRowNo).BackgroundImage = Nothing
+                    ReleaseItemImage(mItemButtonList(vRowNo))
                 End If
             End If
 
@@ -460,10 +461,11 @@ errProc:
                 If FileExists(vImgFile) = True Then
                     mItemButtonList(vRowNo).TextAlign = ContentAlignment.BottomCenter
                     mItemButtonList(vRowNo).BackgroundImageLayout = ImageLayout.Stretch
+                    ReleaseItemImage(mItemButtonList(vRowNo))
                     mItemButtonList(vRowNo).BackgroundImage = System.Drawing.Image.FromFile(vImgFile)
                     vbDispItem = True
                 Else
-                    mItemButtonList(vRowNo).BackgroundImage = Nothing
+                    ReleaseItemImage(mItemButtonList(vRowNo))
                 End If
             End If
             If vbDispItem = False Then
@@ -478,10 +480,10 @@ errProc:
                 End If
             End If
             vRowNo = vRowNo + 1
+            vRS.MoveNext()
             If vRowNo >= vTypeCount Then
                 Exit While
             End If
-            vRS.MoveNext()
         End While
         ' Buttons after the last item are hidden.
         While vRowNo < vTypeCount
@@ -546,11 +548,12 @@ errProc:
                 mNoteButtonList(vRowNo).Visible = True
 
                 vRowNo = vRowNo + 1
-                ' The last button becomes next-page. Its Tag is the ListNo of the note just shown,
-                ' which the next call passes as psListNo.
+                ' The last button becomes next-page. Its Tag is the ListNo of the next note, or
+                ' empty when none remain, which the next call passes as psListNo.
                 If vRowNo >= vButtonCount - 1 Then
+                    vRS.MoveNext()
                     mNoteButtonList(vRowNo).Text = "下頁"
-                    mNoteButtonList(vRowNo).Tag = vRS("ListNo")
+                    If vRS.EOF Then mNoteButtonList(vRowNo).Tag = "" Else mNoteButtonList(vRowNo).Tag = vRS("ListNo")
                     mNoteButtonList(vRowNo).Visible = True
                     Exit While
                 End If
@@ -636,8 +639,9 @@ errProc:
 
                 vRowNo = vRowNo + 1
                 If vRowNo >= vButtonCount - 1 Then
+                    vRS.MoveNext()
                     mNoteButtonList(vRowNo).Text = "下一頁"
-                    mNoteButtonList(vRowNo).Tag = vRS("ListNo")
+                    If vRS.EOF Then mNoteButtonList(vRowNo).Tag = "" Else mNoteButtonList(vRowNo).Tag = vRS("ListNo")
                     mNoteButtonList(vRowNo).Visible = True
                     Exit While
                 End If
@@ -680,5 +684,11 @@ errProc:
         Call ErrorProc(gPOSID & "_DispMenuNote")
         GoTo ExitProc
         Resume Next
+    End Sub
+
+    Private Sub ReleaseItemImage(ByVal poButton As Button)
+        Dim voImage As System.Drawing.Image = poButton.BackgroundImage
+        poButton.BackgroundImage = Nothing
+        If voImage IsNot Nothing Then voImage.Dispose()
     End Sub
 End Class
