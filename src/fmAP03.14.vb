@@ -201,6 +201,7 @@ ErrorHandler:
                         End If
                     Else
                         Me.cmdPOQuery.Visible = False
+                        lRS.Close()
                     End If
                 End If
             End If
@@ -256,10 +257,10 @@ ErrorHandler:
                 ls2 = Mid(msRunMsg, siStartLoc, 5)
                 ls = Me.lblMsg.Text
                 ls = ls & ls2
-                ' Five characters are appended and the first five dropped, so the label keeps its
+                ' As many characters are dropped from the front as are appended, so the label keeps its
                 ' width and scrolls. For example, a 50-space label plus "ABCDE" gives 55
                 ' characters, and Mid from 6 leaves the last 50.
-                Me.lblMsg.Text = Mid(ls, 6)
+                Me.lblMsg.Text = Mid(ls, Len(ls2) + 1)
                 siStartLoc = siStartLoc + 5
             End If
         End If
@@ -423,6 +424,7 @@ ErrorHandler:
                 End If
             End If
         End If
+        lRS.Close()
 
         ' Choosing a type always restarts item paging at page 1 with Previous hidden.
         DispMenuItem(miTypeNo, lsMenuItemCode, 1)
