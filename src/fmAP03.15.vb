@@ -35,9 +35,9 @@ Partial Public Class fmAP03
         vSQL = vSQL & " From PO_H"
         vSQL = vSQL & " Where ShipDate = " & goFC.QuotDate(gOPDate)
         vSQL = vSQL & "   And OrderType <> '1' "
-        vSQL = vSQL & "   And Status <>  " & QuotStr(_T("已取貨"))
-        vSQL = vSQL & "   And Status <>  " & QuotStr(_T("已取消"))
-        vSQL = vSQL & "   And Status <>  " & QuotStr(_T("取消"))
+        vSQL = vSQL & "   And Status <>  " & QuotStr("已取貨")
+        vSQL = vSQL & "   And Status <>  " & QuotStr("已取消")
+        vSQL = vSQL & "   And Status <>  " & QuotStr("取消")
         ' An entry without % is first tried as the sequence part of today's "MP" order number.
         ' Only if that finds nothing does it fall through to a text search.
         If vNo <> "" And InStr(1, vNo, "%", CompareMethod.Text) < 1 Then
@@ -340,6 +340,7 @@ SKIP0:
                     If DoICCard("AddPoint", msTblName, 0, miPoint, sICKey, iStatus, 0) = False Then
                         Msg = _T("IC卡加點失敗")
                         frmMsg.ShowMsg(Msg)
+                        DelItem(fgTmp.Row)
                         GoTo Exit0
                     Else
                         GoTo NextItem
@@ -353,6 +354,7 @@ SKIP0:
                     If DoICCard("DPoint", msTblName, 0, miPoint, sICKey, iStatus, 0) = False Then
                         Msg = _T("IC卡扣點失敗")
                         frmMsg.ShowMsg(Msg)
+                        DelItem(fgTmp.Row)
                         GoTo Exit0
                     End If
                 ' When gsBatchKey is set, any caption that is not an IC prefix leaves here, so the
