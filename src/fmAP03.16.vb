@@ -54,6 +54,9 @@ Partial Public Class fmAP03
             ' The total is read from lblOrderAmt.Tag, not the label text.
             objPO_H.Amt = ValFS(lblOrderAmt.Tag)
 
+            goFC.BeginTrans()
+            bxBegitTrans = True
+
             bmADODB.vSQL = "Update PO_H Set Amt = " & objPO_H.Amt
             bmADODB.vSQL = bmADODB.vSQL & " Where orderno = " & QuotStr(psOrderNo, False)
             goFC.Execute(bmADODB.vSQL, 0)
@@ -108,8 +111,9 @@ Partial Public Class fmAP03
             If objPO_H.AddNew(goFC) = False Then Exit Function
         End If
 
-        ' In this function the transaction covers only the line inserts.
-        goFC.BeginTrans()
+        ' For a new order the transaction covers only the line inserts. For an existing order it
+        ' also covers the header update and the line delete.
+        If bxBegitTrans = False Then goFC.BeginTrans()
         bxBegitTrans = True
 
         objPO_I = New PO_I
