@@ -131,13 +131,13 @@ Partial Public Class fmAP03
             Case bmBase._T("外帶"), bmBase._T("外送")
                 Select Case msTakeOutPriceType
                     Case "2"
-                        If lo.Price2Cap <> "" And lo.Price2 <> 0.01D Then
+                        If lo.Price2Cap <> "" And lo.Price2 <> 0.01D And ls_openCode <> "Y" Then
                             lo.Price = lo.Price2
                             lo.PriceType = "2"
                             lo.PriceCap = lo.Price2Cap
                         End If
                     Case "3"
-                        If lo.Price3Cap <> "" And lo.Price3 <> 0.01D Then
+                        If lo.Price3Cap <> "" And lo.Price3 <> 0.01D And ls_openCode <> "Y" Then
                             lo.Price = lo.Price3
                             lo.PriceType = "3"
                             lo.PriceCap = lo.Price3Cap
@@ -256,6 +256,8 @@ Partial Public Class fmAP03
                                 End If
                             End If
                     End Select
+                Else
+                    Exit Sub
                 End If
             Case "P+", "P-" '會員卡 點數
                 ' With no batch key the member-card path is taken. Otherwise the IC card path is
