@@ -62,6 +62,7 @@ Partial Public Class fmAP03
         ' Only rows with OPDate still NULL are changed in the database.
         bmAdoDb.vSQL = bmAdoDb.vSQL & " AND OPDate is NULL"
         FitsDB.goFC.Execute(bmAdoDb.vSQL, err)
+        If err = 0 Then GoTo EndProc
         ' The grid columns must be zeroed before CalcTotal runs, so that the new total leaves out
         ' the voided line.
         fgTmp.Item(vRows, 3) = 0
@@ -136,9 +137,9 @@ ErrHandle:
             bmADODB.WriteAPLog("BKPOS02", bmBase._T("訂單訂金", ""), bmBase._T("單號", "") & ":" & psOrderNo & bmBase._T("無法對應", ""), Nothing)
             bmBase.WriteLog(bmBase._T("訂單訂金", "") & bmBase._T("單號", "") & ":" & psOrderNo & bmBase._T("無法對應", ""))
         End If
-        rsTmp.Close()
 EndProc:
         On Error Resume Next
+        If rsTmp IsNot Nothing Then rsTmp.Close()
         Exit Sub
 ErrHandle:
         bmBase.ErrorProc("UPDPO_Status_IXLATO")
