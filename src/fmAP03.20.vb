@@ -240,8 +240,10 @@ ErrMILK_writecouponitem:
                     If Not adoRs.EOF Then
                         puItem.TypeNo = CInt(adoRs("TypeNo") & "")
                         puItem.ItemName = adoRs("ItemName") & ""
-                        puItem.Price = ValFS(adoRs("Price1") & "")
-                        puItem.Amt = puItem.Price
+                        If colCTK.TKPrice <= 0 Then
+                            puItem.Price = ValFS(adoRs("Price1") & "")
+                            puItem.Amt = puItem.Price
+                        End If
                         puItem.KPType = adoRs("KPtype") & ""
                         puItem.ItemType = adoRs("ItemType") & ""
                         puItem.ItemCode = adoRs("ItemCode") & ""
@@ -322,7 +324,7 @@ ErrProcAutoNoteItem:
     End Sub
 
 
-    Private Function IC_PointProc(puOrderItem As OrderItem) As Boolean
+    Private Function IC_PointProc(ByRef puOrderItem As OrderItem) As Boolean
         '將ICCardNo記錄到ItemNote, 未來查詢zcardlog
         On Error GoTo ErrIC_PointProc
         IC_PointProc = False
