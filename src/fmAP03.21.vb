@@ -132,8 +132,12 @@ Partial Public Class fmAP03
             End If
         End If
 
-        ' This is the last row, which is the new row only when it was appended.
-        M1 = fgTmp.Rows - 1
+        ' This is the new row: piRow when inserted, otherwise the last row.
+        If piRow > 0 Then
+            M1 = piRow
+        Else
+            M1 = fgTmp.Rows - 1
+        End If
 
         Select Case gvCustApp
             Case "RPSC"
