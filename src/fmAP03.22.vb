@@ -88,7 +88,7 @@ Partial Public Class fmAP03
             vShiftName = ""
             vSQL = "SELECT ShiftID, ShiftName"
             vSQL = vSQL & " FROM SHIFT Order By ShiftID"
-            If frmCombo.PickItem(vSQL, vShiftID, vShiftName) = False Then
+            If frmCombo.PickItem(vSQL, vShiftID, vShiftName) = True Then
                 oCheck.ShiftID = vShiftID
                 oCheck.ShiftName = vShiftName
             End If
