@@ -28,6 +28,7 @@ Partial Public Class fmAP03
         Dim lbSaveOK As Boolean
         Dim liNegItm As Integer
         Dim liSeqCount As Integer
+        Dim lcSavedRows As New List(Of Integer)
 
         lbSaveOK = False
         liSeqNo = piSeqNo
@@ -265,6 +266,7 @@ ReturnParam:
                         fgTmp(miIdx, FGTMP_RNo) = -1
                     End If
                     fgTmp.Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpBackColor, miIdx, 0, miIdx, fgTmp.Cols - 1) = Color.LightGray
+                    lcSavedRows.Add(miIdx)
                 End If
                 If Mid(loOI.ItemName, 1, 4) = _T("訂單提貨", "") Then
                     ' The pickup order number is the remark from its fourth character on. These
@@ -385,6 +387,7 @@ ReturnParam:
                     If Not lrsTmp.EOF Then
                         lsAreaPrinter = lrsTmp("TblType") & ""
                     End If
+                    lrsTmp.Close()
                     ' If no area printer is found, the configured order printer is kept.
                     vSQL = "select code , Dscp  , Remark from xxcode "
                     vSQL = vSQL & " where codetype = 'AreaPrinter' "
@@ -393,6 +396,7 @@ ReturnParam:
                     If Not lrsTmp.EOF Then
                         lsPrinter = lrsTmp("Dscp") & ""
                     End If
+                    lrsTmp.Close()
                     If lsPrinter = "X" Then
                         GoTo SkipPrintOrder
                     End If
@@ -401,7 +405,7 @@ ReturnParam:
                     frmTM88.PrintOrderS1(loOH.OrderPID, loOI.OrderTime, lsPrinter, "", "", Nothing)
                 End If
 SkipPrintOrder:
-                If mvPrintOrderCopy = "Y" Then
+                If mvPrintOrderCopy = "Y" And lsPrinter <> "X" Then
                     frmTM88.PrintOrderS1(loOH.OrderPID, loOI.OrderTime, lsPrinter, "", "", Nothing)
                 End If
         End Select
@@ -477,6 +481,10 @@ ExitFunction:
         ' True only if an error or early exit came between BeginTrans and CommitTrans.
         If lbTransOK Then
             goFC.RollbackTrans() '在local err trap後面 才不會轉error
+            For Each liRow As Integer In lcSavedRows
+                fgTmp(liRow, FGTMP_RNo) = 0
+            Next
+            If gsTableService = "Y" And piSeqNo = 0 Then miTblSeq = 0
         End If
         SaveNewOrder = lbSaveOK
         Exit Function
