@@ -175,12 +175,12 @@ Partial Public Class fmAP03
                 ldPayCheckAmt = puRec.CheckAmt
             End If
 
-            ' The excess is stored in Tax, replacing the label tax, and CheckAmt is raised to
-            ' match, e.g. check 100 paid 120 gives Tax 20 and CheckAmt 120.
+            ' The excess is added to Tax, on top of the label tax, and CheckAmt is raised to
+            ' match, e.g. check 100 paid 120 adds 20 to Tax and gives CheckAmt 120.
             If ldPayCheckAmt > puRec.CheckAmt Then '付款總額大於應收時
                 lsMsg = _T("付款金額大於應收金額, 是否自動調整為溢收?")
                 If frmSure.ShowMsg(lsMsg) = False Then Exit Function
-                puRec.Tax = ldPayCheckAmt - puRec.CheckAmt
+                puRec.Tax = puRec.Tax + (ldPayCheckAmt - puRec.CheckAmt)
                 puRec.CheckAmt = ldPayCheckAmt
             End If
 
