@@ -231,6 +231,18 @@ ErrHand:
             End If
         End If
         CalcCheckAmt()
+        If lcNewCheckAmt > lcDefaultValue Then
+            vTax = CType(lblTax.Tag, Decimal) + lcNewCheckAmt - CType(lblCheckAmt.Tag, Decimal)
+            lblTax.Tag = vTax
+            lblTax.Text = FormatFS(vTax, gAmtFmt)
+            lblTax.Visible = True
+            cmdTax.Visible = True
+            lblCheckAmt.Tag = lcNewCheckAmt
+            lblCheckAmt.Text = VB.Format(lcNewCheckAmt, gAmtFmt)
+            lblCashAmt.Tag = lcNewCheckAmt
+            lblCashAmt.Text = lblCheckAmt.Text
+            ChangePayType(msAreaNo)
+        End If
 
 ExitSub:
         On Error Resume Next
