@@ -104,11 +104,12 @@ PROC_ERR:
                 frmMsg.ShowMsg(lsMsg, "", False)
                 GoTo PROC_EXIT
             End If
-            ' A failed redemption only shows a message. Execution then carries on to the save
+            ' A failed redemption shows a message and stops the checkout before the save
             ' below.
             If HIQbm_FullCoinRedeem(lblVipNo.Text, lvRedeem) = False Then
                 lsMsg = "全額抵扣失敗"
                 frmMsg.ShowMsg(lsMsg, "", False)
+                GoTo PROC_EXIT
             End If
         End If
         WriteLog("SaveorderCheck...")
@@ -459,7 +460,7 @@ PROC_ERR:
                     If lvAmt <> lblOrderAmt.Tag Then
                         '處理中單主檔已開立, 又進來續點新單情況
                         WriteLog("Order Changed:" & lblOrderAmt.Tag & "=>" & lvAmt)
-                    ElseIf lvService <> lblService.Tag Then
+                    ElseIf lvService <> lblService.Tag Or lvDiscount <> lblDiscount.Tag Then
                         ' The stored discount and service replace the recalculated ones only when
                         ' no open order item is newer than the bill's last update.
                         If IsOCheckDataOK(lsChkFileDate, cmdCheck.Tag) = True Then
@@ -521,7 +522,7 @@ PROC_ERR:
             lvTmp = rs("FileDate") & ""
             ' Any open item filed after the bill's last update means the stored bill is out of
             ' date.
-            If CVDate(lvTmp) > CVDate(pvCheckLastUpdate) Then
+            If lvTmp <> "" AndAlso CVDate(lvTmp) > CVDate(pvCheckLastUpdate) Then
                 Exit Function
             End If
             IsOCheckDataOK = True
