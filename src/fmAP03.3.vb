@@ -23,13 +23,13 @@ Partial Public Class fmAP03
         Dim vRow As Integer
         vRow = fgTmp.Row
 
-        lRNo = ValFS(fgTmp(vRow, FGTMP_RNo))
-
         If vRow < 1 Then
             sMITEM = _T("請選擇墨攻禮券退單", "")
             frmMsg.ShowMsg(sMITEM, "", False)
             Exit Sub
         End If
+
+        lRNo = ValFS(fgTmp(vRow, FGTMP_RNo))
 
         ' A row with no RNo has not been saved to ORDERI yet, so there is nothing to cancel.
         If lRNo < 1 Then
