@@ -87,12 +87,13 @@ Partial Public Class fmAP03
             If DiscountTypeCode = "S" Then
                 If frmNumKey.ShowInput(vPassword, bmBase._T("輸入要設定的單價", ""), "") = False Then GoTo ExitSub
                 DiscountRate = bmBase.ValFS(vPassword)
+            Else
+                ' The picked code is a percentage of the price. For example, "90%" on a price of 120
+                ' gives 108 before rounding, and with quantity 2 the line amount is 216.
+                DiscountTypeCode = Replace(DiscountTypeCode, "%", "")
+                MinQty = Val(DiscountTypeCode)
+                DiscountRate = Price * MinQty / 100
             End If
-            ' The picked code is a percentage of the price. For example, "90%" on a price of 120
-            ' gives 108 before rounding, and with quantity 2 the line amount is 216.
-            DiscountTypeCode = Replace(DiscountTypeCode, "%", "")
-            MinQty = Val(DiscountTypeCode)
-            DiscountRate = Price * MinQty / 100
             DiscountRate = RoundDiscount(DiscountRate, mvDiscountRound)
             DiscountPrice = DiscountRate * ItemQty
             fgTmp.Item(RowNo, 5) = DiscountRate
