@@ -226,10 +226,10 @@ Partial Public Class fmAP03
         vSQL = vSQL & " Where OrderNo = " & QuotStr(lsOrderNo)
         vSQL = vSQL & " Order by ListNo "
         lRs = goFC.Execute(vSQL)
-        ' With no item rows the sub leaves here. The deposit and discount lines already added
-        ' stay, but CalcTotal and the remark step below do not run.
+        ' With no item rows the item loop is skipped. The deposit and discount lines already added
+        ' stay, and CalcTotal and the remark step below still run.
         If lRs.EOF Then
-            GoTo ExitSub
+            GoTo ItemsDone
         End If
 
         lsPriceCap = ""
@@ -268,6 +268,7 @@ Partial Public Class fmAP03
             AddOrderPO_Item(lsPONote, lsMemberNo, lvQty, lvPrice, lvAmt, lsItemNote, lsPriceType, lsPriceCap, lsKPType, lsItemType, lsItemCode, lsDelMark)
             lRs.MoveNext()
         Loop
+ItemsDone:
         ' Totals are recalculated once, after every item line is in the grid.
         CalcTotal()
 
