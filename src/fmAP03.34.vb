@@ -60,6 +60,7 @@ Partial Public Class fmAP03
             lAmt = (lQty * lItemPrice)
             vSQL = "Update OrderI set Amt = " & lAmt
             vSQL = vSQL & " , Remark = '' "
+            vSQL = vSQL & " , DelMark = '' "
             vSQL = vSQL & " , UpdDate = " & goFC.GetDateString
             vSQL = vSQL & " Where RNo = " & piRNo
             goFC.Execute(vSQL)
@@ -201,7 +202,7 @@ Partial Public Class fmAP03
         vSQL = vSQL & " , UpdDate = " & goFC.GetDateString
         vSQL = vSQL & " Where RNo = " & piRNo
         goFC.Execute(vSQL)
-        WriteLog(vORDERI.ItemName & _T("=> 招待修改數量: ") & lQty & "=>" & (lQty = lValue))
+        WriteLog(vORDERI.ItemName & _T("=> 招待修改數量: ") & lQty & "=>" & (lQty - lValue))
         ' The grid row is changed the same way as the database row, so CalcTotal sees the split
         ' before the new row is added.
         fgTmp.Item(viRow, 4) = Val(fgTmp.Item(viRow, 4)) - lAmt
@@ -293,6 +294,8 @@ ERR_PROC:
             lLastAmt = lQty * lItemPrice
             fgTmp.Item(viRow, 4) = lLastAmt
             fgTmp.Item(viRow, FGTMP_ItemNote) = ""
+            ' 檢視點單總計
+            CalcTotal()
             GoTo EXIT_PROC
         End If
         '------------------------------------------
