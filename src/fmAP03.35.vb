@@ -103,6 +103,8 @@ Partial Public Class fmAP03
                 Else
                     sMsg = sMsg & "(B/L)"
                 End If
+                WriteLog(sMsg)
+                DisplblMsg(lblMsg, sMsg, 0)
             Else
                 ff = New frmL90
                 ' Only these four types start a document; "" exits without printing, and any other
@@ -285,7 +287,11 @@ ErrHand:
                             frmMsg.ShowMsg(sMsg, "", False)
                             GoTo ExitSub
                         End If
-                        HoldToPO(RcvDate, "")
+                        If HoldToPO(RcvDate, "") = False Then
+                            sMsg = _T("", "")
+                            WriteLog(sMsg)
+                            GoTo ExitSub
+                        End If
                     Else
                         If HoldToPO("", cmdHold.Tag) = False Then
                             sMsg = _T("", "")
@@ -417,7 +423,7 @@ ErrHand:
                 End If
             End If
             WriteLog("HoldTableService:PrintPreOrder")
-            PrintPreOrder(rd.OrderPID, "")
+            PrintPreOrder(msTblName & "-" & miTblSeq, "")
         Else
             Dim sRemark As String
             If lblTitle.Tag = "" Then
