@@ -428,6 +428,7 @@ ErrorHandler:
     'S00AP006
     '單項退單
     Private Sub cmdItemReturn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdItemReturn.Click
+        On Error GoTo ErrorHandler
 
         Dim lsMsg, lsOrderPID As String
         Dim lbNoPrintKB, lbPrintOrder As Boolean
