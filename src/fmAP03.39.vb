@@ -111,6 +111,7 @@ Partial Public Class fmAP03
             lDiscountUnit = i05 - lDiscountPrice
         End If
 
+        s09 = aTypeNoCap
         If InStr(aTypeNoCap, "ND") <= 0 Then
             s09 = "ND" & aTypeNoCap
         End If
@@ -270,6 +271,7 @@ ErrProc:
                         i02 = i05 - i01
                     End If
 
+                    s05 = lTypeNoCap
                     If InStr(lTypeNoCap, "ND") <= 0 Then
                         s05 = "ND" & lTypeNoCap
                     End If
@@ -344,7 +346,7 @@ ErrProc:
         iRow = fgTmp.Row
         ' fgTmp.Tag holds a row offset. No line can be drawn above it, and column 0 shows the row
         ' index minus Tag, so with Tag 3 row 5 is numbered 2.
-        If ValFS(fgTmp.Tag) > iRow Then
+        If iRow >= 1 AndAlso ValFS(fgTmp.Tag) > iRow Then
             s01 = _T("點單區所選位置無法劃線, 請調整位置", "")
             frmMsg.ShowMsg(s01, "", False)
             Exit Sub
@@ -435,6 +437,7 @@ ErrProc:
 
         ' The last row has nowhere to move.
         If iRow >= fgTmp.Rows - 1 Then Exit Sub
+        If ValFS(fgTmp.Tag) >= iRow Then Exit Sub
 
         s01 = fgTmp.Cell(CellPropertySettings.flexcpAlignment, fgTmp.Row, 1)
         s02 = fgTmp.Cell(CellPropertySettings.flexcpForeColor, fgTmp.Row, 1)
