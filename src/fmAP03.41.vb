@@ -461,6 +461,8 @@ Partial Public Class fmAP03
                                 Else
                                     GoTo ExitProc
                                 End If
+                            Else
+                                GoTo ExitSub
                             End If
                     End Select
                 End If
