@@ -99,7 +99,7 @@ Partial Public Class fmAP03
         lsINVNo = oImpRS("Remark") & ""
         lsCardNo = oImpRS("Cardno") & ""
         lsTxnPoint = oImpRS("TxnPoint")
-        lsTxnDate = Format(Now(), "yyMMddhhmmss")
+        lsTxnDate = Format(Now(), "yyMMddHHmmss")
         lsTxnDept = oImpRS("TxnDept") & ""
         ' If the point return fails, the function exits before ORDERI or the grid is changed.
         If Not HIQbm_PointADD(lsINVNo, lsTxnDate, "Hi-QPoint001", lsTxnPoint, "2023/12/13 23:59:59", lsTxnDate, myCTK, "-", "沖正", lsTxnDept) Then
@@ -228,11 +228,12 @@ SysErr:
         oImpRS = goFC.Execute(vSQL, 0)
         If oImpRS.EOF Then
 
-            lsTmpStr = _T("無對應沖正票券資料, 請與資訊部門聯繫 : ", "") & lsCardNo
+            lsTxnDate = Format(Now(), "yyMMddHHmmss")
+            lsTmpStr = _T("無對應沖正票券資料, 請與資訊部門聯繫 : ", "") & psCOUPON_ID
             frmMsg.ShowMsg(lsTmpStr, "", False)
-            lsTmpStr = _T("票券沖正作業, ", "") & lsTxnDate & ": Coupon_id:" & lsCardNo & _T(" : VCardLog 無對應資料", "")
+            lsTmpStr = _T("票券沖正作業, ", "") & lsTxnDate & ": Coupon_id:" & psCOUPON_ID & _T(" : VCardLog 無對應資料", "")
             WriteLog(lsTmpStr)
-            WriteAPLog(App.EXEName, _T("沖正票券無對應vCardLog", ""), lsCardNo & "\" & lsINVNo, Nothing)
+            WriteAPLog(App.EXEName, _T("沖正票券無對應vCardLog", ""), psCOUPON_ID & "\" & lsTxnDept, Nothing)
             GoTo Function_Exit
         Else
             lsINVNo = oImpRS("Remark") & ""
@@ -389,7 +390,7 @@ SysErr:
         End If
 
         ' The values are compared as numbers, so a quantity equal to the limit is accepted.
-        If ValFs(psItemQty) > ValFs(lsMax_Point) Then
+        If ValFs(psItemQty) <= 0 Or ValFs(psItemQty) > ValFs(lsMax_Point) Then
             lsTmpStr = (VbCrLf & _T("數量輸入超過可抵扣數量, 請重新操作", ""))
             frmMsg.ShowMsg(lsTmpStr, "", False)
             GoTo Function_Exit
