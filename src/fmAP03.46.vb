@@ -130,6 +130,7 @@ Partial Public Class fmAP03
                 Exit Function
             End If
         Else
+            lsCardNo = lsItemNo
             lsErrMsg = bmBase._T("無對應沖正票券資料, 請與資訊部門聯繫 : ", "") & lsCardNo
             frmMsg.ShowMsg(lsErrMsg, "", False)
             lsErrMsg = bmBase._T("票券沖正作業, ", "") & lsModule & ": Coupon_id:" & lsCardNo & bmBase._T(" : VCardLog 無對應資料", "")
