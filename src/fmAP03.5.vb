@@ -245,24 +245,24 @@ InvVoidCheckErr:
             sMsg = sMsg & vbCrLf & "金額:" & sInvAmt
             sMsg &= vbCrLf & "確定要作廢重開嗎?"
             If frmSure.ShowMsg(sMsg, "", True) = False Then
-                Exit Function
+                GoTo InvVoidSetEnd
             ElseIf InvoiceVoid(sInvNoFounded, False) = True Then
                 WriteAPLog(App.EXEName, _T("發票作廢", ""), _T("發票號碼:", "") & sInvNoFounded, Nothing)
             Else
                 WriteAPLog(App.EXEName, _T("發票作廢失敗", ""), _T("發票號碼:", "") & sInvNoFounded, Nothing)
-                Exit Function
+                GoTo InvVoidSetEnd
             End If
             If TxnTmpFileSave(sInvDate, sCheckNo) = False Then
                 sMsg = _T("產生TxnTmp_", "") & gPOSID & ".txt" & _T("失敗", "")
                 frmMsg.ShowMsg(sMsg, "", False)
                 WriteAPLog(App.EXEName, _T("作廢重開", ""), sMsg, Nothing)
-                Exit Function
+                GoTo InvVoidSetEnd
             End If
             sTxnTmpFile = App.Path & "\TxnTmp_" & gPOSID & ".txt"
             If FileExists(sTxnTmpFile) = False Then
                 sMsg = _T("找不到暫存檔:" & sTxnTmpFile, "")
                 WriteAPLog(App.EXEName, _T("作廢重開", ""), sMsg, Nothing)
-                Exit Function
+                GoTo InvVoidSetEnd
             End If
             TxnTmpFileLoad(fgTmp)     '讀入暫存檔, 顯示在畫面上
             CalcTotal()              '統計金額
@@ -274,6 +274,7 @@ InvVoidCheckErr:
         End If
 InvVoidSetEnd:
         On Error Resume Next
+        If Not rec Is Nothing Then rec.Close()
         InvVoidSet = bRet
         Exit Function
 InvVoidSetErr:
