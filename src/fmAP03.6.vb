@@ -323,11 +323,20 @@ EH:
             ' A1 give HT123456_A1.txt.
             sFileName = CStr(App.Path) & "\HT" & RightFS(gvNoByDate, 6) & "_" & msTblName & ".txt"
             If FileExists(sFileName) Then
+                On Error Resume Next
+                Err.Clear()
                 fgTmp.LoadGrid(sFileName, C1.Win.C1FlexGrid.FileFormatEnum.TextComma, C1.Win.C1FlexGrid.FileFlags.None, System.Text.Encoding.Default)
                 ' The file is deleted once loaded so the same order is not added again on the next
-                ' open. Totals are then recalculated from the loaded rows.
-                System.IO.File.Delete(sFileName)
-                Call CalcTotal()
+                ' open. Totals are then recalculated from the loaded rows. If loading fails, the
+                ' file is kept.
+                If Err.Number = 0 Then
+                    On Error GoTo EH
+                    System.IO.File.Delete(sFileName)
+                    Call CalcTotal()
+                Else
+                    ErrorProc(gPOSID & "_POSOrder")
+                    On Error GoTo EH
+                End If
             End If
         End If
 
