@@ -48,9 +48,14 @@ Partial Public Class fmAP03
                     If I >= (l - 1) Then
                         mPayItemList(I).Text = "下一頁"
                         ' On this button, Tag holds ItemNo, not Remark, and it is passed back as
-                        ' psItemNo. With ItemNo >= that value, the next page starts at this
-                        ' record.
-                        mPayItemList(I).Tag = R.Item("ItemNo")
+                        ' psItemNo. With ItemNo >= that value, the next page starts at the
+                        ' record after this page.
+                        R.MoveNext()
+                        If R.EOF Then
+                            mPayItemList(I).Tag = ""
+                        Else
+                            mPayItemList(I).Tag = R.Item("ItemNo")
+                        End If
                         Exit Do
                     End If
                     R.MoveNext()
@@ -62,7 +67,7 @@ Partial Public Class fmAP03
                 Do While I < l - 1
                     mPayItemList(I).Visible = False
                     I = I + 1
-                    If I < l - 1 Then
+                    If I <= l - 1 Then
                         mPayItemList(l - 1).Text = "下一頁"
                         mPayItemList(l - 1).Tag = ""
                     End If
