@@ -121,16 +121,19 @@ Partial Public Class fmAPMenu
         vM.Add(Line)
         Line = "電子發票列印明細" & vbTab & aUseInvE_D
         vM.Add(Line)
-        If InvE_Dir = "" Then InvE_Dir = "未設定目錄"
+        Dim aDirLabel As String = InvE_Dir
+        If aDirLabel = "" Then aDirLabel = "未設定目錄"
         ' An empty setting is replaced by a label that is not an existing directory, so the list
-        ' then shows the second label. From here on InvE_Dir may hold a label, not a path.
-        If DirExists(InvE_Dir) = False Then InvE_Dir = "目錄不存在"
-        Line = "電子發票資料目錄" & vbTab & InvE_Dir
+        ' then shows the second label. InvE_Dir itself keeps the configured path.
+        If DirExists(InvE_Dir) = False Then aDirLabel = "目錄不存在"
+        Line = "電子發票資料目錄" & vbTab & aDirLabel
         vM.Add(Line)
 
-        ' The ADD, VOID, UNVOID and ERR subfolders are created when missing. Any failure shows a
-        ' message and jumps to ExitPro, which skips the list window and the installation checks.
+        ' The ADD, VOID, UNVOID and ERR subfolders are created when missing, if the data directory
+        ' exists. Any failure shows a message and jumps to ExitPro, which skips the list window and
+        ' the installation checks.
         Dim aPath As String = InvE_Dir & "\ADD"
+        If DirExists(InvE_Dir) = False Then GoTo SubDirDone
 
         If DirExists(aPath) = False Then
             If MakeDirPath(aPath) = False Then
@@ -166,6 +169,7 @@ Partial Public Class fmAPMenu
                 GoTo ExitPro
             End If
         End If
+SubDirDone:
         Line = "商家統編" & vbTab & BNO
         vM.Add(Line)
         ' The older ini value is offered only when no password is stored and the ini value is
@@ -205,7 +209,7 @@ Partial Public Class fmAPMenu
         ' When the directory is missing, the backup-file checks are skipped but the list collected
         ' so far is still shown.
         If DirExists(InvE_Dir) = False Then
-            Line = "沒找到備份資料夾" & vbTab & InvE_Dir
+            Line = "沒找到備份資料夾" & vbTab & aDirLabel
             vM.Add(Line)
             GoTo Exit1
         End If
