@@ -93,10 +93,10 @@ ErrExit:
         On Error Resume Next
         Update_M_Check = bOK
         Exit Function
-' Resume Next carries on after the failing statement, so the remaining steps still run.
+' Resume ErrExit skips the remaining steps, so the result stays False.
 ErrHand:
         ErrorProc("Update_M_Check")
-        Resume Next
+        Resume ErrExit
     End Function
 
 
@@ -495,9 +495,8 @@ ErrHand:
             sDefault = sValue & ".EXE"
         End If
 
-        ' The match uses sValue, not sDefault, so "KDS" goes to C:\KDS but "KDS.EXE" falls to Case
-        ' Else and is installed under C:\BK35\AP7.
-        Select Case sValue
+        ' The match uses sDefault without ".EXE", so both "KDS" and "KDS.EXE" go to C:\KDS.
+        Select Case Replace(sDefault, ".EXE", "")
             Case "BNSERV"
                 UpdateAP7(sDefault, "C:\BNServ", "/")
             Case "BKKPORTSRV"
