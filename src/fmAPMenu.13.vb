@@ -56,9 +56,12 @@ Partial Public Class fmAPMenu
                         sV = sK & mSubSubKey.GetValue(sPCCK)
                         sData = sData & sV & vbCrLf
                     Next
+                    mSubSubKey.Close()
                 Next
+                mSubKey.Close()
             End If
         Next
+        mKey.Close()
 
         Dim s As String
         Dim mTxtFile As String
@@ -765,9 +768,9 @@ ErrHandler:
         If Not frmANumKey.ShowInput2(sI, sDis, sURL) Then GoTo cmdEnd
         sURL = sI
         Call FitsDB.goFC.SetParamValue("MPOURL", sURL)
-        ' InStr without a compare argument is case-sensitive, and a match anywhere in the text
+        ' InStr with a text compare ignores case, and a match anywhere in the text
         ' counts.
-        If InStr(sURL, "http://") < 1 Then
+        If InStr(sURL, "http://", CompareMethod.Text) < 1 And InStr(sURL, "https://", CompareMethod.Text) < 1 Then
             sURL = "http://" & sURL
         End If
         sData = "" & sURL & vbLf
