@@ -714,7 +714,10 @@ ErrorHandler:
 
         lsOldIP = getIni(App.Path & "\InvPost.ini", "PARAM", "EndPoint")
 
-        If InStr(lsOldIP, lsNewIP, CompareMethod.Text) > 1 Then
+        If lsNewIP = "" Then
+            lsMsg = lsFile & " 沒有HostIP"
+            frmMsg.ShowMsg(lsMsg)
+        ElseIf InStr(lsOldIP, lsNewIP, CompareMethod.Text) > 1 Then
             lsMsg = "上傳網址檢查OK"
             frmMsg.ShowMsg(lsMsg)
         Else
