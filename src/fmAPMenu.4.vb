@@ -135,6 +135,7 @@ Partial Public Class fmAPMenu
                 Case "BK0401", "AP401" : obj = cmdBK0401
                 Case "BKPO", "AP402" : obj = cmdBKPO
                 Case "BK0403", "AP403" : obj = cmdBK0403
+                Case "ID0103" : obj = cmdID0103
                 Case "ID0104", "APS04" : obj = cmdID0104
                 Case "BKSQLBACKUP" : obj = cmdBKSQLbackup
                 Case "BK0011", "AP011" : obj = cmdBK0011
