@@ -56,6 +56,7 @@ Partial Public Class fmAPMenu
                 oProcess.Kill()
             End If
         Next
+        fgProc.Rows = fgProc.FixedRows
 
 ExitPoint:
         On Error Resume Next
@@ -616,7 +617,7 @@ ErrHandler:
         fmCombo.fgCode.AddItem("LPT1" & vbTab & _T("快速帳單"))
         ' Cancelling the list leaves the stored printer unchanged.
         If fmCombo.PickList(vPrintCheck) = False Then
-            Exit Sub
+            GoTo ExitPoint
         End If
 
         txtPrintCheck.Text = vPrintCheck
@@ -625,6 +626,7 @@ ErrHandler:
 
 ExitPoint:
         On Error Resume Next
+        fmCombo.Dispose()
         fmCombo = Nothing
         Exit Sub
 ErrHandler:
