@@ -15,6 +15,7 @@ Public Class fmBK0002
     Const FGKPORT_Remark As Integer = 6
     Const FGKPORT_FileDate As Integer = 7
     Const FGKPORT_UpdDate As Integer = 8
+    Private toolTip1 As New ToolTip() '宣告一個提示對象
 
     Private Sub initForm()
         ' On error, ErrorProc logs the failure and Resume Next carries on with the next statement,
@@ -25,7 +26,6 @@ Public Class fmBK0002
         Me.Cursor = Cursors.WaitCursor
         DoEvents()
         Dim sMsg As String
-        Dim toolTip1 As New ToolTip() '宣告一個提示對象 
         toolTip1.SetToolTip(lblProgID, App.UpdateDate)
 
         Me.Text = ""
@@ -189,7 +189,6 @@ L1:
         fi = My.Computer.FileSystem.GetFileInfo(path1 & "\" & filename1)
 
         liststr = fi.CreationTime
-        Dim toolTip1 As New ToolTip() '宣告一個提示對象 
         toolTip1.SetToolTip(lblProgID, liststr)
 Exit_Sub:
         On Error Resume Next
@@ -301,6 +300,7 @@ L1:
         vSQL = "Select RNo, KPort, KPortType, KPortName, "
         vSQL = vSQL & " PrintList, PrintItem, Remark, FileDate, UpdDate "
         vSQL = vSQL & " From KPORT "
+        vSQL = vSQL & " Order By KPort "
         Call FGLoad(fgKPort, vSQL)
         DoEvents()
 
@@ -313,7 +313,7 @@ Exit_Sub:
         Exit Sub
 L1:
         Call ErrorProc("cmdDelKPort_Click")
-        Resume Next
+        Resume Exit_Sub
     End Sub
 
     Private Sub cmdPrintItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPrintItem.Click
