@@ -111,7 +111,7 @@ L1:     ErrorProc("initForm") : GoTo L0 : Resume Next
                 ' The loop stops before the MoveNext that would follow the last increment. On page
                 ' 2 with 36 buttons it stops after 35 moves, so the page starts at the 36th
                 ' record, right after the 35 shown on page 1.
-                If iBegIdx >= (iPageIdx - 1) * iCount Then
+                If iBegIdx > (iPageIdx - 1) * (iCount - 1) Then
                     Exit Do
                 End If
                 rs.MoveNext()
@@ -257,7 +257,7 @@ L1:     ErrorProc("AddButtonToPanel") : GoTo L0 : Resume Next
         sTmp = myFile.CreationTime
 
         'toolTip
-        Dim ToolTip1 As New ToolTip
+        Static ToolTip1 As New ToolTip
         ToolTip1.SetToolTip(lblProgID, CStr(sTmp))
 
 L0:     On Error Resume Next
@@ -651,6 +651,7 @@ L1:     ErrorProc("lblProgID_Click") : GoTo L0 : Resume Next
                         GoTo L0
                     Case Else
                         frmTM88.PrintPack(CStr(sNewOrderPID), "", oPackPrinter)
+                        GoTo L0
                 End Select
 
                 sTmp = _T("打包單印表機型式設定錯誤:") & sTblSeqT
@@ -663,6 +664,7 @@ L0:
             Dim sOK_Printer As String
             Dim sNoChgList As String
             Dim bCPrinted As Boolean = False
+            Dim bOBPrinted As Boolean = False
 
             sOrderChgTbl = sOrderPID & "->" & sNewOrderPID
 
@@ -697,6 +699,8 @@ L0:
                         For iPrinter As Integer = 0 To UBound(PrintArr)
                             sOK_Printer = PrintArr(iPrinter)
                             frmTM88.PrintChgNote(sOK_Printer, CStr(sTblName), CStr(sTmp3), sOrderChgTbl)
+                            If sOK_Printer = "CPrinter" Then bCPrinted = True
+                            If sOK_Printer = sOB_Printer Then bOBPrinted = True
                         Next
                     ElseIf InStr((sOK_Printer), "/", CompareMethod.Text) > 1 Then
                         Dim PrintArr() As String
@@ -704,6 +708,8 @@ L0:
                         For iPrinter As Integer = 0 To UBound(PrintArr)
                             sOK_Printer = PrintArr(iPrinter)
                             frmTM88.PrintChgNote(sOK_Printer, CStr(sTblName), CStr(sTmp3), sOrderChgTbl)
+                            If sOK_Printer = "CPrinter" Then bCPrinted = True
+                            If sOK_Printer = sOB_Printer Then bOBPrinted = True
                         Next
                     Else
                         frmTM88.PrintChgNote(sOK_Printer, CStr(sTblName), CStr(sTmp3), sOrderChgTbl)
@@ -715,7 +721,7 @@ L0:
             If sOB_Printer <> "" Then
                 ' When OB_Printer is the same as OK_Printer, it is skipped so no printer gets the
                 ' same note twice.
-                If sOB_Printer <> sOK_Printer Then
+                If sOB_Printer <> sOK_Printer AndAlso Not bOBPrinted Then
                     frmTM88.PrintChgNote(sOB_Printer, CStr(sTblName), CStr(sTmp3), sOrderChgTbl)
                     If sOB_Printer = "CPrinter" Then
                         bCPrinted = True
