@@ -49,6 +49,8 @@ Public Class fmCustDisp2L
                 For n = 1 To r - 1
                     If fmAP03.fgTmp.RowHidden(n) Then
                         fgTmp.RowHidden(n) = True
+                    Else
+                        fgTmp.RowHidden(n) = False
                     End If
                 Next
             End If
