@@ -41,9 +41,10 @@ L1:
         Dim lsTmp2 As String = ""
 
         bmBase.WriteLog("fmCustDispFS.ShowForm")
-        ' This cancels a pending hide. The tick count l keeps its value, so the next countdown
-        ' continues from it.
+        ' This cancels a pending hide. The tick count l is reset, so the next countdown
+        ' starts from zero.
         Timer1.Enabled = False
+        l = 0
         lblLine1.Text = psLine1
         lblLine2.Text = psLine2
         lblLine3.Text = psLine3
