@@ -195,8 +195,8 @@ ErrHandler:
     ''' <summary>
     ''' Order matters here: the log row is written first, then the receipt is printed, then the Cust
     ''' balance is updated. If the log insert fails, the balance is left unchanged. The new balance
-    ''' is computed from the value GetCustNo read, and it is stored as an absolute value rather than
-    ''' an increment.
+    ''' is computed from the value GetCustNo read, and the stored balance is reduced by the deducted
+    ''' amount rather than overwritten.
     ''' </summary>
     Private Sub cmdDeduct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeduct.Click
         On Error GoTo ErrHandler
@@ -292,7 +292,7 @@ ErrHandler:
             If chkPrintIC.Checked Then
                 PrintICTxn(vCustNo, TXNTYPE_DEDUCTAMT, True, TxnAmt, vNewBonusAmt, txtOrderPID.Text)
             End If
-            moCntCust.SQL = " update cust set TBonusAmt =  " & vNewBonusAmt & " where custno = " & QuotStr(vCustNo)
+            moCntCust.SQL = " update cust set TBonusAmt = TBonusAmt - " & TxnAmt & " where custno = " & QuotStr(vCustNo)
             moCntCust.Execute()
 
             vMsg = "成功自卡片上抵扣" & TxnAmt & "元" & vbCrLf & vbCrLf
@@ -719,7 +719,7 @@ ErrHandler:
         Dim vCustName As Object
         vPrinter = GetSetting("AP7", "KP", "CPrinter", "")
         If vPrinter = "" Then
-            Exit Function
+            GoTo ErrExit
         End If
 
         If FM.IsPrinterInstalled(vPrinter) = False Then
@@ -736,6 +736,7 @@ ErrHandler:
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taCenterBottom
             .FontBold = True
             vLine1 = "IC卡交易憑據"
+            .Paragraph = vLine1
             .FontBold = False
             .FontSize = 12
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taLeftBottom
@@ -795,6 +796,7 @@ ErrHandler:
 ErrExit:
         On Error Resume Next
         PrintICTxn = bOK
+        FM.Dispose()
         Exit Function
 
 ErrHandler:
@@ -834,6 +836,7 @@ ErrHandler:
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taCenterBottom
             .FontBold = True
             vLine1 = "IC卡交易憑據"
+            .Paragraph = vLine1
             .FontBold = False
             .FontSize = 12
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taLeftBottom
@@ -904,6 +907,7 @@ ErrHandler:
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taCenterBottom
             .FontBold = True
             vLine1 = "IC卡交易憑據"
+            .Paragraph = vLine1
             .FontBold = False
             .FontSize = 12
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taLeftBottom
