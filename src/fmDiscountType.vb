@@ -274,7 +274,7 @@ Public Class fmDiscountType
                 fgNoDiscount.AddItem(lvOldVal)
 
                 ''總金額
-                ldNo_disc_amt = ldNo_disc_amt + ValFS(pFG.Item(li_row, 4))
+                ldNo_disc_amt = ldNo_disc_amt + (ldSubTemp * Val(pFG.Item(li_row, 5)))
 
             End If
 nextline3:
