@@ -45,7 +45,7 @@ Public Class fmID0104
         Exit Sub
 ErrorHandler:
         ErrorProc("initForm")
-        ' Each handler reports through ErrorProc and then resumes at the statement after the one
+        ' Each handler reports through ErrorProc; most then resume at the statement after the one
         ' that failed.
         Resume Next
     End Sub
@@ -132,7 +132,7 @@ ErrorHandler:
         oFileInfo = My.Computer.FileSystem.GetFileInfo(vPath & "\" & vFileName)
         Dim xx As Object = oFileInfo.CreationTime
 
-        Dim myToolTip As New ToolTip
+        Static myToolTip As New ToolTip
         myToolTip.SetToolTip(lblProgID, xx)
         Exit Sub
 ErrorHandler:
@@ -190,7 +190,7 @@ ErrorHandler:
 
         FGLoad(fgList, vSQL)
         oRS = FitsDB.goFC.Execute(vSQL, 0)
-        If fgList.Rows < 1 Then
+        If fgList.Rows < 2 Then
             vMsg = _T("找不到資料", "")
             frmMsg.ShowMsg(vMsg, "", False)
         Else
@@ -202,7 +202,7 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         ErrorProc("cmdOK_Click")
-        Resume Next
+        Exit Sub
     End Sub
 
     Private Sub txtDateE_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDateE.DoubleClick
