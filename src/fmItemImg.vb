@@ -132,7 +132,9 @@ Err_Handler:
             Dim sNewFileName As String
             strFileName = fd.FileName
             oldbit = bmBase.LoadImageFromFile(strFileName)
+            Dim prevImg As Image = picImage.Image
             picImage.Image = oldbit
+            If prevImg IsNot Nothing Then prevImg.Dispose()
             ' Read before resizing, because the new Bitmap would not carry the source's format.
             Dim tmpFormat As ImageFormat = oldbit.RawFormat
             iViewWd = 800
@@ -146,13 +148,14 @@ Err_Handler:
                 File.Delete(sNewFileName)
             End If
             tmpImg.Save(sNewFileName, tmpFormat)
+            tmpImg.Dispose()
         End If
 Ext_Handler:
         On Error Resume Next
         Exit Sub
 Err_Handler:
         ErrorProc("cmdSelectImage_Click")
-        Resume Next
+        Resume Ext_Handler
     End Sub
 
 End Class
