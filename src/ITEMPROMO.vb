@@ -116,4 +116,22 @@ Public Class ITEMPROMO
         End Get
     End Property
 
+    Public Property ItemName() As String
+        Set(ByVal Value As String)
+            set_Item("ItemName", Value)
+        End Set
+        Get
+            Return get_Item("ItemName")
+        End Get
+    End Property
+
+    Public Property ItemCode() As String
+        Set(ByVal Value As String)
+            set_Item("ItemCode", Value)
+        End Set
+        Get
+            Return get_Item("ItemCode")
+        End Get
+    End Property
+
 End Class

@@ -357,6 +357,8 @@ ErrorHandler:
         pItem.PTimeB = txtPTimeB.Text
         pItem.PTimeE = txtPTimeE.Text
         pItem.CustType = txtCustType.Text
+        pItem.ItemName = txtItemName.Text
+        pItem.ItemCode = txtItemCode.Text
         pItem.SpecialPrice = txtSpecialPrice.Text
         pItem.DiscountRate = txtDiscountRate.Text
         pItem.UserID = gUserID
@@ -876,6 +878,7 @@ ErrorHandler:
     Private Sub cmdExportData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExportData.Click
         Dim lrs As FitsRS
         Dim lvDestDIR, lvDestDIR0, lvFEX, lvFN, lvMsg
+        On Error GoTo ErrorHandler
 
         FolderBrowserDialog1.ShowDialog()
         lvDestDIR = FolderBrowserDialog1.SelectedPath
@@ -893,9 +896,9 @@ ErrorHandler:
         lvFEX = Dir(AddBackslash(lvDestDIR, "\") & "PP" & "*.txt", vbNormal)
         Do While Not lvFEX = ""
             lvFN = AddBackslash(lvDestDIR, "\") & lvFEX
-            lvDestDIR0 = GetFileNameNoExt(lvFN) & ".bak"
-            If FileExists(CStr(lvDestDIR0)) Then
-                Kill(CStr(lvDestDIR0))
+            lvDestDIR0 = GetFileNameNoExt(CStr(lvFEX)) & ".bak"
+            If FileExists(CStr(AddBackslash(lvDestDIR, "\") & lvDestDIR0)) Then
+                Kill(CStr(AddBackslash(lvDestDIR, "\") & lvDestDIR0))
             End If
             My.Computer.FileSystem.RenameFile(CStr(lvFN), CStr(lvDestDIR0))
             DoEvents()
