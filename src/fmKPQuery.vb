@@ -174,6 +174,10 @@ ErrorHandler:
       fgKPort(vRow, 7) = vCodeName
     Next
     fgKPort.AutoSize(0, fgKPort.Cols - 1)
+    If fgKPort.Row >= 1 Then
+      lblKPName0.Text = fgKPort(fgKPort.Row, 7)
+      lblKPName1.Text = fgKPort(fgKPort.Row, 7)
+    End If
 
     vBKKPortSrvName = GetUserName()
     bRunAutoStart = False
@@ -201,7 +205,7 @@ ErrorHandler:
     sImgName = ""
     Do While vDirFile <> ""
       sImgName = GetFileNameNoExt(vDirFile)
-      If InStr(1, sImgName, "BKKPortSrv", CompareMethod.Text) > 1 Then
+      If InStr(1, sImgName, "BKKPortSrv", CompareMethod.Text) > 0 Then
         bRunAutoStart = True
         GoTo End_Check
       End If
@@ -215,7 +219,7 @@ ErrorHandler:
     sImgName = ""
     Do While vDirFile <> ""
       sImgName = GetFileNameNoExt(vDirFile)
-      If InStr(1, sImgName, "BKKPortSrv", CompareMethod.Text) > 1 Then
+      If InStr(1, sImgName, "BKKPortSrv", CompareMethod.Text) > 0 Then
         bRunAutoStart = True
         GoTo End_Check
       End If
@@ -229,7 +233,7 @@ ErrorHandler:
     sImgName = ""
     Do While vDirFile <> ""
       sImgName = GetFileNameNoExt(vDirFile)
-      If InStr(1, sImgName, "BKKPortSrv", CompareMethod.Text) > 1 Then
+      If InStr(1, sImgName, "BKKPortSrv", CompareMethod.Text) > 0 Then
         bRunAutoStart = True
         GoTo End_Check
       End If
