@@ -431,9 +431,9 @@ ErrorHandler:
                 vOrderAmt = ValFS(fg2(i, 6))
                 vAreaNo = fg2(i, 1)
                 vTblName2 = fg2(i, 3)
-                vCheckNo = fg2(i, 8)
+                vCheckNo = fg2(i, 7)
 
-                ' Only rows whose column 8 is empty are checked for minimum spend.
+                ' Only rows whose column 7 is empty are checked for minimum spend.
                 If vCheckNo <> "" Then
                 Else
 
