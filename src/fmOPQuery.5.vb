@@ -224,6 +224,7 @@ Partial Public Class fmOPQuery
 
 CancelProc:
         On Error Resume Next
+        cmdDelete.Tag = ""
         Me.Enabled = True
         Me.Cursor = Cursors.Default
         Exit Sub
