@@ -71,6 +71,9 @@ Partial Public Class fmOPQuery
 
             lvCancelPID = ""
 
+            FitsDB.goFC.BeginTrans()
+            lvTran = True
+
             '回復桌號
             If lvUserID <> "" Then
                 vSQL = "Select OrderPID, TblName From ORDERH "
@@ -87,14 +90,15 @@ Partial Public Class fmOPQuery
                     lvTblName = rsOC("TblName") & ""
                     ' Each order PID is appended to lvCancelPID, and the result is stored in the
                     ' OCHECK remark.
-                    lvCancelPID = "/" & lvCancelPID & rsOC("OrderPID")
+                    lvCancelPID = lvCancelPID & "/" & rsOC("OrderPID")
                     vSQL = "Select * From TBLINFO "
                     vSQL = vSQL & " Where TblName = " & QuotStr(lvTblName)
                     rsTB = FitsDB.goFC.Execute(vSQL)
-                    ' Tables already updated in earlier passes of this loop stay updated when a
+                    ' Tables already updated in earlier passes of this loop are rolled back when a
                     ' later table is missing.
                     If rsTB.EOF Then
                         lvMsg = _T("找不到這個桌號") & ":" & lvTblName
+                        frmMsg.ShowMsg(lvMsg, "")
                         GoTo ErrHandle
                     End If
 
@@ -120,10 +124,8 @@ Partial Public Class fmOPQuery
                 Loop
             End If
 
-            ' These TBLINFO updates run before BeginTrans, so a rollback in ErrHandle does not
-            ' undo them.
-            FitsDB.goFC.BeginTrans()
-            lvTran = True
+            ' The TBLINFO updates above run in the same transaction, so a rollback in ErrHandle
+            ' undoes them.
 
             '更新帳單
             vSQL = "UPDATE ORDERH SET "
@@ -176,7 +178,7 @@ Partial Public Class fmOPQuery
                 lvCustNo = ""
                 Do While Not rsOC.EOF
                     ' Every invoice number ends with CrLf, so the Split below always yields a
-                    ' trailing empty element; it fails the length check and is logged as InvNoERR.
+                    ' trailing empty element; it is skipped and not logged.
                     lvCustNo = lvCustNo & rsOC("InvNo") & ControlChars.CrLf
                     rsOC.MoveNext()
                 Loop
@@ -215,7 +217,7 @@ Partial Public Class fmOPQuery
                                 lvMsg = lvMsg & lvRemark
 
                                 WriteText(lvMsg, AddBackslash(lvDir, "\") & "Void\" & lvCustNo & ".txt")
-                            Else
+                            ElseIf lvCustNo <> "" Then
                                 WriteLog("InvNoERR:" & lvCustNo)
                             End If
                         Next
@@ -259,7 +261,7 @@ ErrProc:
         Dim lvPOSTotalCount As Decimal
         On Error GoTo ErrProc
 
-        Dim vsp As frmVSPBlank
+        Dim vsp As frmVSPBlank = Nothing
         Dim lvPrinter As String
         Dim lvPrint As String
         Dim lvX As String
@@ -352,6 +354,7 @@ ErrProc:
 
 ErrHandle:
         On Error Resume Next
+        If vsp IsNot Nothing Then vsp.Dispose()
         Exit Sub
 ErrProc:
         ErrorProc("cmdPrintItem8cm_Click")
