@@ -12,8 +12,8 @@ Partial Public Class fmOPQuery
 	''' card-type totals.
 	''' </summary>
 	Private Sub PrintCurDayRpt() 'YS03-33 列出收款資料
-		' ErrorProc reports any failure, and Resume Next then continues with the statement after
-		' it, so the report still reaches EndDoc and the preview.
+		' ErrorProc reports any failure, and the report then stops without reaching EndDoc or
+		' the preview.
 		On Error GoTo ErrHandle
 		Dim frm As frmPrint
 		Dim rs1, rs2 As FitsRS
@@ -157,7 +157,7 @@ Partial Public Class fmOPQuery
 				TServAmt = TServAmt + vServAmt
 				TDiscAmt = TDiscAmt + vDisAmt
 				TTaxAmt = TTaxAmt + vTaxAmt
-				TAdjAmt = TAdjAmt + vToDis
+				TAdjAmt = TAdjAmt + vDeductAmt
 				TCashAmt = TCashAmt + AsCash
 				
 				' Voided bills (DelMark "X") still add to TQty and all sums. CashCount only feeds
@@ -498,9 +498,10 @@ Partial Public Class fmOPQuery
 		End With
 		' The document must be ended before the preview dialog is shown.
 		frm.ShowDialog()
+		frm.Dispose()
 		Exit Sub
 		ErrHandle: 
 		ErrorProc("PrintCurDayRpt")
-		Resume Next
+		Exit Sub
 	End Sub
 End Class
