@@ -130,12 +130,13 @@ L1:
                         lcInt1 = lcLastI + 1
                     Else
                         Me.fgList.AddItem(lcItem)
+                        lcLastI = Me.fgList.Rows - 1
                         Exit Do
                     End If
                 Loop
                 Select Case lcItemType
                     Case "S2", "SX"
-                        Me.fgList.Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpAlignment, Me.fgList.Rows - 1, 1) = C1.Win.C1FlexGrid.Classic.AlignmentSettings.flexAlignRightCenter
+                        Me.fgList.Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpAlignment, lcLastI, 1) = C1.Win.C1FlexGrid.Classic.AlignmentSettings.flexAlignRightCenter
                 End Select
             Next
         End With
