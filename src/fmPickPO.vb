@@ -205,7 +205,7 @@ L0:
         Dim lsData As String = ""
 
         liRow = _grid.Row
-        If liRow < 0 OrElse liRow > _grid.LastRow Then
+        If liRow < 1 OrElse liRow > _grid.LastRow Then
             lsMsg = _T("請選擇一筆資料, 或按[取消]", "")
             frmMsg.ShowMsg(lsMsg, "", False)
             Exit Sub
@@ -379,7 +379,8 @@ L1:
 
         _selectCol = -1
         _selectName = ""
-        If Me.ShowDialog = Windows.Forms.DialogResult.OK Then
+        mvCancel = True
+        If Me.ShowDialog = Windows.Forms.DialogResult.OK OrElse Not CBool(mvCancel) Then
             Return True
         End If
 
@@ -601,9 +602,11 @@ L1:
         vSQL += " Where OrderNo = " + QuotStr(lsNo, False)
         ' PO_I is still keyed by the old number at this point, so its update must use lsNo, not
         ' lsNewData.
+        On Error GoTo L2
         goFC.Execute(vSQL, 0)
+        On Error GoTo L1
 
-        ' Because of Resume Next, a failed statement is reported by ErrorProc and then skipped,
+        ' Apart from the PO_H update, a failed statement is reported by ErrorProc and then skipped,
         ' and the steps after it still run.
         vSQL = "Update PO_I Set OrderNo = " + QuotStr(lsNewData, False)
         vSQL += " , ShipDate = " + goFC.QuotDate(llDate)
@@ -622,6 +625,9 @@ L0:
 L1:
         Call ErrorProc("cmdUpdateDate_Click")
         Resume Next
+L2:
+        Call ErrorProc("cmdUpdateDate_Click")
+        Exit Sub
     End Sub
 
     Private Sub cmdPrintPO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrintPO.Click
