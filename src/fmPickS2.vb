@@ -71,7 +71,7 @@ L1:
             miPage = lvLastRow - 1
         End If
 
-        If lvLastRow = 1 Then
+        If lvLastRow <= 1 Then
             cmdPagePrev.Visible = False
             cmdPageNext.Visible = False
         ElseIf miPage = 0 Then
@@ -109,9 +109,9 @@ L1:
                 If lvItem = "" Then
                 Else
                     mItemButtonList(lj).Text = lvItem
-                    ' Tag carries grid column 1, the kitchen-ticket type, which cmdItem_Click
-                    ' returns.
-                    mItemButtonList(lj).Tag = lvColorCode
+                    ' Tag carries the grid row index, from which cmdItem_Click reads the
+                    ' kitchen-ticket type and item code.
+                    mItemButtonList(lj).Tag = liRow
                     mItemButtonList(lj).Visible = True
                     lj = lj + 1
                     If lj > mItemButtonList.Count - 1 Then Exit For
@@ -321,10 +321,10 @@ L1:
         btnItem = TryCast(sender, Button)
 
         mvItemName = btnItem.Text
-        mvKPType = btnItem.Tag
-        ' Looks up the first row whose name matches, so when two options share a name the first
-        ' one's code is returned; no match gives an empty code.
-        liRow = fgList.FindRow(mvItemName, 0, 0)
+        ' Reads the clicked option's own grid row from Tag, so the KP type and code belong
+        ' together even when two options share a name.
+        liRow = CInt(btnItem.Tag)
+        mvKPType = Trim(fgList.Item(liRow, 1))
         If liRow < 0 Then
             mvItemCode = ""
         Else
