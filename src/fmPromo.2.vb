@@ -25,6 +25,7 @@ Partial Public Class fmPromo
         bmADODB.vSQL = bmADODB.vSQL & " Where 1 <> 1 "
         FitsDB.goFC.Execute(bmADODB.vSQL, 0)
         If Err.Number <> 0 Then
+            On Error GoTo ErrPart
             If gDBDscp = "PG_SQL" Then
                 bmADODB.vSQL = "  CREATE TABLE PROMOL2 ("
                 bmADODB.vSQL = bmADODB.vSQL & " RNo  serial PRIMARY KEY  ,"
@@ -322,9 +323,9 @@ ErrPart:
         Dim S As Object
         S = v.CreationTime
 
-        Dim ToolTip1 As ToolTip
-        ' Each click creates another ToolTip on the same label.
-        ToolTip1 = New ToolTip()
+        Static ToolTip1 As ToolTip
+        ' The first click creates a ToolTip on the same label, and later clicks reuse it.
+        If ToolTip1 Is Nothing Then ToolTip1 = New ToolTip()
         ToolTip1.SetToolTip(lblProgID, S)
 
 ExitSub:
