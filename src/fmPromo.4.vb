@@ -5,13 +5,15 @@ Partial Public Class fmPromo
     Inherits System.Windows.Forms.Form
 
     Private Sub cmdExportData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExportData.Click
-        On Error GoTo ErrorPart
         On Error GoTo ResumeNext
+        On Error GoTo ErrorPart
         Dim vLogStr As String
         Dim vFolderStr As String
         Dim vFileNameStr As String
         Dim rsPromoL2 As FitsRS
-        Me.FolderBrowserDialog1.ShowDialog()
+        If Me.FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then
+            GoTo ResumeNext
+        End If
 
         vFolderStr = Me.FolderBrowserDialog1.SelectedPath
         ' The form has not been disabled yet, so leaving here needs no cleanup.
@@ -54,6 +56,7 @@ ResumeNext:
         On Error Resume Next
         Me.Enabled = True
         Me.Cursor = Cursors.Default
+        If rsPromoL2 IsNot Nothing Then rsPromoL2.Close()
         Exit Sub
 ErrorPart:
         ErrorProc("fmPromo_cmdExportData_Click")
@@ -219,6 +222,7 @@ ErrorPart:
 
                         rsPromoItem.MoveNext()
                     End While
+                    rsPromoItem.Close()
 
                 Else
                     ' This branch is reached when CheckItem is empty. With an empty CheckGroup the
@@ -253,6 +257,7 @@ ErrorPart:
 
                         rsPromoItem.MoveNext()
                     End While
+                    rsPromoItem.Close()
                 End If
 NextRecord:
                 rsPromo.MoveNext()
@@ -269,6 +274,8 @@ NextRecord:
         End With
 ResumeNext:
         On Error Resume Next
+        If rsPromoItem IsNot Nothing Then rsPromoItem.Close()
+        If rsPromo IsNot Nothing Then rsPromo.Close()
 
         Exit Sub
 ErrorPart:
@@ -295,6 +302,7 @@ ErrorPart:
         Else
             vSumAmt = Val(rsSum("SumAmt") & "")
         End If
+        rsSum.Close()
         ' The total is inserted as an unquoted number.
         vSQL = " update orderi set orderamt = " & vSumAmt
         vSQL = vSQL & " where opdate is null "
