@@ -300,7 +300,7 @@ Partial Public Class fmPromo
                                 ' numerically and writes one summed line. A TP row always ends the
                                 ' rule search for this trigger, even when nothing matched.
                                 For Each aPromoItem In aPromoList
-                                    If ValFS(aPromo.MatchGroup) = ValFS(aPromoItem.TypeNo) Then
+                                    If aPromoItem.Tag <> "X" AndAlso ValFS(aPromo.MatchGroup) = ValFS(aPromoItem.TypeNo) Then
                                         If aPromo.PriceCode < 0 Then
                                             llReduce += aPromo.PriceCode * -1
                                         ElseIf aPromo.PriceCode >= 1 Then
@@ -437,7 +437,7 @@ Partial Public Class fmPromo
                                                 LReduce = llValue - aPromo.PriceCode
                                             Else
                                                 LReduce = llValue - _
-                                                Int(aPromoItem.Price * aPromo.PriceCode + 0.5)
+                                                Int(llValue * aPromo.PriceCode + 0.5)
                                             End If
                                         Case PromoType_KK
                                             ' Discount is the trigger's own price plus the first
@@ -547,7 +547,7 @@ NextProc:
                         llTAValue = aPromo.PriceCode * -1
                         ' A fixed TD discount repeats once per full MatchQty of subtotal. Subtotal
                         ' 5,200 with MatchQty 1,000 passes a quantity of 5.
-                        writeDO(fg, aPromo.PromoName, llTAValue, CInt(CLng(llSubTotal) \ CLng(aPromo.MatchQty)), True)
+                        writeDO(fg, aPromo.PromoName, llTAValue, If(CLng(aPromo.MatchQty) > 0, CInt(CLng(llSubTotal) \ CLng(aPromo.MatchQty)), 1), True)
                         pbPromoAdded = True
                         Exit For
                     ElseIf aPromo.PriceCode < 1 Then  '割引率の場合
