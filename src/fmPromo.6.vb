@@ -362,7 +362,7 @@ TryAgain:       iRow = mfgCheck.FindRow(sItem2, iRow + 1, "CheckItem")
                                     ' fraction paid, rounded half up. Example with dblSale 200:
                                     ' code -30 gives 30, code 150 gives 50, code 0.8 gives 200 -
                                     ' 160 = 40, and code 0 gives 200.
-                                    dblSale = (dblItemPrice * dCheckQty) + dblCheckPrice
+                                    dblSale = dblSale + dblCheckPrice
                                     If Val(sPriceCode) < 0 Then
                                         sPrice = Val(sPriceCode) * -1
                                     ElseIf Val(sPriceCode) >= 1 Or Val(sPriceCode) = 0 Then
@@ -499,10 +499,10 @@ ContinueForLoop:
         If iRow > 0 Then
             '先找出所有總價
             For pvRow = 1 To pFG.Rows - 1
-                ' Column 4 is summed for each row whose column 4 value is not the CheckItem of a
+                ' Column 4 is summed for each row whose item code is not the CheckItem of a
                 ' TA rule.
                 dblCheckPrice = bmBase.ValFS(pFG.Item(pvRow, 4))
-                sItem = pFG.Item(pvRow, 4)
+                sItem = pFG.Item(pvRow, 1)
 
                 pvRow_1 = mfgCheck.FindRow(sItem, 1, "CheckItem")
                 If pvRow_1 > 0 Then
