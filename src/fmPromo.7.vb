@@ -46,7 +46,7 @@ Partial Public Class fmPromo
 
     Private Sub cmdImportData_Click(sender As Object, e As EventArgs) Handles cmdImportData.Click
 
-        On Error GoTo ErrorPoint
+        On Error GoTo ErrorHandler
 
         ' The dialog lists only files whose names match PP*.txt.
         OpenFileDialog1.Filter = _T("促銷資料檔", "") & "|PP*.txt"
@@ -100,7 +100,9 @@ ErrorPoint:
         Me.Enabled = True
         Me.Cursor = Cursors.Default
         Exit Sub
+ErrorHandler:
         ErrorProc("fmPromo_cmdExportData_Click")
+        GoTo ErrorPoint
         Resume Next
 
     End Sub
