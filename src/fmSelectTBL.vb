@@ -141,7 +141,11 @@ ErrHand:
 
         ' This is set after every visible tab has its AreaNo, because the selection handler loads
         ' tables from the selected tab's Tag.
-        Me.tabPage.SelectedIndex = 0 '最後再顯示第一個
+        If miDispAreaIdx >= 0 Then
+            Me.tabPage.SelectedIndex = miDispAreaIdx '最後再顯示預設區域
+        Else
+            Me.tabPage.SelectedIndex = 0 '最後再顯示第一個
+        End If
 
         Exit Sub
 ErrHand:
@@ -236,7 +240,19 @@ ErrHand:
         Dim btn As Button
         Dim vText As String = "", vColor As String = ""
         ' Old buttons are removed before redrawing, so switching tabs does not stack duplicates.
+        Dim lOldCtrls As New List(Of Control)
+        Dim lOldFonts As New List(Of Font)
+        For Each lCtrl As Control In Me.tabPage.SelectedTab.Controls
+            lOldCtrls.Add(lCtrl)
+            If lCtrl.Font IsNot Me.tabPage.SelectedTab.Font Then lOldFonts.Add(lCtrl.Font)
+        Next
         Me.tabPage.SelectedTab.Controls.Clear()
+        For Each lCtrl As Control In lOldCtrls
+            lCtrl.Dispose()
+        Next
+        For Each lFont As Font In lOldFonts
+            lFont.Dispose()
+        Next
         DoEvents()
 
         vSQL = "select * from tblinfo "
