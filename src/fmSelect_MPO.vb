@@ -84,7 +84,7 @@ L1:
         ' new pick starts.
         mSelectedRows.Clear()
 
-        mbMultiple = False
+        mbMultiple = True
 
         PickCode = ""
         PickDscp = ""
