@@ -901,7 +901,7 @@ L1:
                 End If
                 If mvService <> 0 Then
                     vText = CStr(fgList.Rows - 1) + vbTab
-                    vText = vText & "服務費" & vbTab
+                    vText = vText & _T("服務費", "") & vbTab
                     vText = vText & "1" & vbTab
                     vText = vText & mvService
                     fgList.AddItem(vText)
@@ -1010,6 +1010,7 @@ L1:
                     GoTo L0
                 End If
                 Me.fgTbl(vRow, FGTBL_OrderAmt) = ValFS(vRtn)
+                Me.cmdOK.Visible = False
                 Dim vSlipRate
                 vSlipRate = Int(vRtn * 100 / vAmtMax + 0.5)
                 Me.fgTbl(vRow, FGTBL_SlipRate) = vSlipRate
@@ -1025,6 +1026,7 @@ L1:
                     frmSure.ShowMsg(vMsg, "", "N")
                 Else
                     Me.fgTbl(vRow, FGTBL_SlipRate) = vRtn
+                    Me.cmdOK.Visible = False
                     vAmt = Int(vAmtMax * Val(vRtn) / 100 + 0.5)
                     Me.fgTbl(vRow, FGTBL_OrderAmt) = vAmt
                     CalcTotal(FGTBL_SlipRate)
