@@ -348,6 +348,7 @@ Exception:
 FIN:
         On Error Resume Next
         fm = Nothing
+        If rs IsNot Nothing Then rs.Close()
         Exit Sub
 
 Exception:
@@ -548,14 +549,14 @@ Exception:
             ' The address is BillAddr1, a space, then BillAddr2. With an empty BillAddr1 it starts
             ' with a space.
             Me.txtBillAddr2.Text = Me.txtAddr1.Text & " " & rs.Item("BillAddr2")
-            ' The three remark columns are joined by line breaks, so there are always three lines
-            ' even when some columns are blank.
-            Me.txtRemark.Text = rs.Item("Remark") & vbCrLf & rs.Item("Remark1") & vbCrLf & rs.Item("Remark2")
+            ' Only Remark1 is shown here, as it is the column that cmdOK writes back.
+            Me.txtRemark.Text = "" & rs.Item("Remark1")
 
         End If
 
 Finish:
         On Error Resume Next
+        If rs IsNot Nothing Then rs.Close()
         Exit Sub
 
 Exception:
@@ -711,6 +712,7 @@ Exception:
             With frmCombo
                 If .PickRST(rs, OCode, ODscp, "", "") = False Then Exit Sub
             End With
+            strS2 = ODscp
             If Me.txtRemark.Text <> "" Then
                 Me.txtRemark.Text = Me.txtRemark.Text & "." & strS2
             Else
