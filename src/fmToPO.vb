@@ -122,6 +122,8 @@ L1:
 L10:
         If pbNoAddr Then
             Me.pnlAddr.Visible = False
+        Else
+            Me.pnlAddr.Visible = True
         End If
         ' ShowDialog returns once the form is hidden, either by cmdOK after DataCheck passes or by
         ' cmdExit. Only cmdOK sets mbOK, so only that path returns True.
@@ -296,6 +298,7 @@ L1:
         vSQL &= "   or Tel2 Like " & QuotStr(ls, False)
         vSQL &= "   or Mobile Like " & QuotStr(ls, False)
         vSQL &= "   or IDNo Like " & QuotStr(ls, False)
+        vSQL &= "   or CustNo Like " & QuotStr(ls, False)
         vSQL &= " Order By CustNo "
         rs = goFC.Execute(vSQL, 0)
 
@@ -323,8 +326,8 @@ L2:
         Me.txtVIPNo.Text = ls
         ' Tag is set to the member number only on this path.
         Me.txtVIPNo.Tag = ls
-        Me.txtTEL1.Text = rs!TEL1 & ""
-        Me.txtTEL2.Text = rs!Mobile & ""
+        Me.txtTEL1.Text = rs!TEL1
+        Me.txtTEL2.Text = rs!Mobile
         Me.txtCustName.Text = rs!CustName & ""
 L0:
         On Error Resume Next
