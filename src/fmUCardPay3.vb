@@ -1210,7 +1210,7 @@ L1:
                 vSQL = vSQL & " TxnDateTime varchar (20)  ,"
                 vSQL = vSQL & " RefNo varchar (20)  NULL  ,"
                 vSQL = vSQL & " LogData varchar (650)  ,"
-                vSQL = vSQL & " AddAmtData varchar (650)  ,"
+                vSQL = vSQL & " AddAmtLog varchar (650)  ,"
                 vSQL = vSQL & " POSID varchar (20)  ,"
                 vSQL = vSQL & " UserID varchar (20)  ,"
                 vSQL = vSQL & " Remark varchar (40)  NULL  ,"
@@ -1756,12 +1756,12 @@ L1:
 
         loSR.Close()
 
-        ' "USB" is written as port 0; otherwise only the final character of the port name is kept,
-        ' so "COM3" gives "3".
+        ' "USB" is written as port 0; otherwise the "COM" prefix is removed from the port name,
+        ' so "COM3" gives "3" and "COM10" gives "10".
         If txtPort.Text = "USB" Then
             lsTmp = Replace(lsTmp, "[UCardPort]", "0")
         Else
-            lsTmp = Replace(lsTmp, "[UCardPort]", RightFS(txtPort.Text, 1))
+            lsTmp = Replace(lsTmp, "[UCardPort]", Replace(txtPort.Text, "COM", "", 1, -1, CompareMethod.Text))
         End If
         lsTmp = Replace(lsTmp, "[UCard_StoreID]", txtTMLocationID.Text)
         lsTmp = Replace(lsTmp, "[UCard_TCPHostIP]", txtHostIP.Text)
