@@ -280,7 +280,7 @@ ReturnParam:
                             lsUpdUserID = lrsTmp("UpdUserID") & ">" & psCheckNo
                             ' The appended check number is cut to 40 characters in total.
                             lsUpdUserID = Mid(lsUpdUserID, 1, 40)
-                            vSQL = "Update PO_H set status = " & QuotStr(_T("已取貨", ""), False)
+                            vSQL = "Update PO_H set status = " & QuotStr("已取貨", False)
                             vSQL = vSQL & " , ShipDate = " & goFC.QuotDate(gOPDate)
                             vSQL = vSQL & " , UpdUserID = " & QuotStr(lsUpdUserID, False)
                             vSQL = vSQL & " , UpdDate = " & gGetDate

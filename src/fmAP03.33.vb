@@ -117,10 +117,10 @@ Partial Public Class fmAP03
         End If
         ' OrderType '1' and orders already picked up, cancelled or voided are never offered.
         vSQL = vSQL & "   And OrderType <> '1' "
-        vSQL = vSQL & "   And Status <>  " & QuotStr(_T("已取貨"))
-        vSQL = vSQL & "   And Status <>  " & QuotStr(_T("已取消"))
-        vSQL = vSQL & "   And Status <>  " & QuotStr(_T("已作廢"))
-        vSQL = vSQL & "   And Status <>  " & QuotStr(_T("取消"))
+        vSQL = vSQL & "   And Status <>  " & QuotStr("已取貨")
+        vSQL = vSQL & "   And Status <>  " & QuotStr("已取消")
+        vSQL = vSQL & "   And Status <>  " & QuotStr("已作廢")
+        vSQL = vSQL & "   And Status <>  " & QuotStr("取消")
         If lsIn <> "" Then
             vSQL = vSQL & "   And ( CustName Like " & QuotStr("%" & lsIn & "%")
             vSQL = vSQL & "   or Tel1 Like " & QuotStr("%" & lsIn & "%")
