@@ -68,7 +68,9 @@ Partial Public Class fmAP03
         vSQL = vSQL & ",UpdDate=" & goFC.GetDateString
         vSQL = vSQL & " WHERE RNO =" & QuotStr(lRNo, False)
         vSQL = vSQL & " AND OPDate is NULL"
-        goFC.Execute(vSQL, 0)
+        Dim lRows As Integer
+        goFC.Execute(vSQL, lRows)
+        If lRows = 0 Then GoTo Exit_Renamed
 
         ' The grid row is zeroed to match the Qty=0 and Amt=0 written to ORDERI.
         fgTmp(vRow, 3) = 0
@@ -118,7 +120,9 @@ Err_Renamed:
                     vSQL = vSQL & ",UpdDate=" & goFC.GetDateString
                     vSQL = vSQL & "WHERE RNO =" & QuotStr(lRNo, False)
                     vSQL = vSQL & " AND OPDate is NULL"
-                    goFC.Execute(vSQL, 0)
+                    Dim lRows As Integer
+                    goFC.Execute(vSQL, lRows)
+                    If lRows = 0 Then GoTo Exit_Renamed
                 End If
 
                 fgTmp(vRow, 3) = 0
