@@ -39,7 +39,7 @@ Partial Public Class fmAP03
         On Error GoTo SysErr
         '
         liOrderSeq = fgTmp.Row
-        liRNO = ValFs(fgTmp(liOrderSeq, FGTMP_RNo))
+        If liOrderSeq >= 1 Then liRNO = ValFs(fgTmp(liOrderSeq, FGTMP_RNo))
 
 
         ' Data rows start at 1, so a row below 1 means no line is selected.
@@ -164,7 +164,7 @@ SysErr:
 
         liOrderSeq = fgTmp.Row
 
-        liRNO = ValFs(fgTmp(liOrderSeq, FGTMP_RNo))
+        If liOrderSeq >= 1 Then liRNO = ValFs(fgTmp(liOrderSeq, FGTMP_RNo))
 
 
         If liOrderSeq < 1 Then
