@@ -809,7 +809,7 @@ PROC_ERR:
         On Error GoTo PROC_ERR
         ' psTxnID is set before the call, so it changes even when the call fails. hh is the
         ' 12-hour hour, so times 12 hours apart on the same day give the same ID.
-        psTxnID = Format(Now, "yyMMddhhmmss")
+        psTxnID = Format(Now, "yyMMddHHmmss")
         DRADAVEX_PointRedeem = False
         Dim sMsg As String, sCTK_Reply() As String
 
@@ -1335,7 +1335,7 @@ PROC_ERR:
             Exit Function
         End If
 
-        sTxnID = Format(Now, "yyMMddhhmmss")
+        sTxnID = Format(Now, "yyMMddHHmmss")
 
         uCTK.TKAPID = "DRADAVEX2"
         uCTK.TxnType = "COUPSEND"
@@ -1399,7 +1399,7 @@ PROC_ERR:
         Dim uCTK As UDT_CTK
         HIQbm_CouponSendCancel = False
 
-        sTxnID = Format(Now, "yyMMddhhmmss")
+        sTxnID = Format(Now, "yyMMddHHmmss")
 
         uCTK.TKAPID = "DRADAVEX2"
         uCTK.TxnType = "COUPVOID"
@@ -1513,7 +1513,7 @@ PROC_ERR:
                 If Not vRSx.EOF Then
                     aa = vRSx("Remark") & ""
                     sPointQty = vRSx("TxnPoint")
-                    psRMMTID = Format(Now, "yyMMddhhmmss")
+                    psRMMTID = Format(Now, "yyMMddHHmmss")
                     ggl_TxnId = vRSx("TxnDept") & ""
                     ' ggl_TxnId, the original purchase TID, is passed so HIQbm_CouponSendCancel
                     ' can relabel the original row; psRMMTID set just above is not sent. A failure
@@ -1567,7 +1567,7 @@ PROC_ERR:
                         aa = vRSx("Remark") & ""
                         psCoupon_NO = vRSx("Cardno") & ""
                         sCouponQty = vRSx("TxnPoint")
-                        psRMMTID = Format(Now, "yyMMddhhmmss")
+                        psRMMTID = Format(Now, "yyMMddHHmmss")
                         ggl_TxnId = ssplit(1)
                         If Not DRADAVEX_CouponProcess(aa, psCoupon_NO, sCouponQty, psRMMTID, "cancel", gUCTK, ggl_TxnId) Then
                             WriteAPLog(App.EXEName, "沖正票券發動CTK錯誤", psCoupon_NO + "\" + aa)
@@ -1619,7 +1619,7 @@ PROC_ERR:
                     If Not vRSx.EOF Then
                         aa = vRSx("Remark") & ""
                         sPointQty = vRSx("TxnPoint")
-                        psRMMTID = Format(Now, "yyMMddhhmmss")
+                        psRMMTID = Format(Now, "yyMMddHHmmss")
                         ggl_TxnId = vRSx("TxnDept") & ""
                         ' The points are given back through POINTADD with the same quantity. A
                         ' failure clears HIQbarcode and continues with the next row.
@@ -1668,7 +1668,7 @@ PROC_ERR:
             msg = msg & _T("將發動健康幣兌換沖正作業")
             frmMsg.ShowMsg(msg)
             iPointCancel = iPointCancel * -1
-            psRMMTID = Format(Now, "yyMMddhhmmss")
+            psRMMTID = Format(Now, "yyMMddHHmmss")
             bmADODB.vSQL = "Select * FROM OCHECK "
             bmADODB.vSQL = bmADODB.vSQL & "WHERE CheckNo = " & QuotStr(sCheckNo)
 
@@ -1775,7 +1775,7 @@ PROC_ERR:
             CardNo = vResult("Remark") & ""
             TXdept = vResult("TxnDept") & ""
             gvResult = vResult("refcheckno") & ""
-            msg = Format(Now, "yyMMddhhmmss")
+            msg = Format(Now, "yyMMddHHmmss")
             gvCTK.TKAPID = "DRADAVEX2"
             gvCTK.TxnType = "UPLOADCA"
             ' Fields: C, the member number from the upload row's Remark, a new time-based ID,
@@ -1951,7 +1951,7 @@ PROC_ERR:
             Exit Function
         End If
 
-        sTxnID = Format(Now, "yyMMddhhmmss")
+        sTxnID = Format(Now, "yyMMddHHmmss")
 
         uCTK.TKAPID = "MILK"
         uCTK.TxnType = "COUPONRE"

@@ -239,7 +239,7 @@ SysErr:
             lsINVNo = oImpRS("Remark") & ""
             lsCardNo = oImpRS("Cardno") & ""
             lsTxnPoint = oImpRS("TxnPoint")
-            lsTxnDate = Format(Now(), "yyMMddhhmmss")
+            lsTxnDate = Format(Now(), "yyMMddHHmmss")
             ' The "cancel" mode reverses the redemption. If it fails, the order line is left as it
             ' is.
             If DRADAVEX_CouponProcess(lsINVNo, lsCardNo, lsTxnPoint, lsTxnDate, "cancel", myCTK, lsTxnDept) = False Then
@@ -397,7 +397,7 @@ SysErr:
         End If
 
         '=============================================================
-        lsTxnDate = Format(Now(), "yyMMddhhmmss")
+        lsTxnDate = Format(Now(), "yyMMddHHmmss")
         ' The coupon is redeemed at this point. A missing menu item or a failed save after this
         ' only gives a warning and is not rolled back.
         If DRADAVEX_CouponProcess(lsRMM_TID, lsCardNO, psItemQty, lsTxnDate, "normal", myCTK_R, "") = False Then
