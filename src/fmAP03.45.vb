@@ -90,9 +90,9 @@ Partial Public Class fmAP03
         If oImpRS.EOF Then
 
 
-            lsTmpStr = _T("無對應沖正健康幣交易資料: VCardLog, 請與資訊部門聯繫 : ", "") & lsCardNo
+            lsTmpStr = _T("無對應沖正健康幣交易資料: VCardLog, 請與資訊部門聯繫 : ", "") & lsTmpNote
             frmMsg.ShowMsg(lsTmpStr, "", False)
-            WriteAPLog(App.EXEName, _T("沖正健康幣無對應vCardLog", ""), lsCardNo & "\" & lsINVNo, Nothing)
+            WriteAPLog(App.EXEName, _T("沖正健康幣無對應vCardLog", ""), lsTxnDept & "\" & lsRMM_TID, Nothing)
             GoTo Function_Exit
         End If
 
