@@ -113,6 +113,8 @@ L1:
             For j = 1 To lnRows - 1
                 If fmAP03.fgTmp.RowHidden(CInt(j)) = True Then
                     fgTmp.RowHidden(CInt(j)) = True
+                Else
+                    fgTmp.RowHidden(CInt(j)) = False
                 End If
             Next
         End If
