@@ -359,7 +359,7 @@ Exit_Sub:
         Exit Sub
 L1:
         Call ErrorProc("cmdPrintItem_Click")
-        Resume Next
+        Resume Exit_Sub
     End Sub
 
     Private Sub cmdPrintList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPrintList.Click
@@ -398,7 +398,7 @@ Exit_Sub:
         Exit Sub
 L1:
         Call ErrorProc("cmdPrintList_Click")
-        Resume Next
+        Resume Exit_Sub
     End Sub
 
     Private Sub cmdSetKportPrinter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSetKportPrinter.Click
@@ -472,7 +472,7 @@ Exit_Sub:
         Exit Sub
 L1:
         Call ErrorProc("cmdSetKportPrinter_Click")
-        Resume Next
+        Resume Exit_Sub
     End Sub
 
     Private Sub cmdChangePrinter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdChangePrinter.Click
@@ -542,7 +542,7 @@ Exit_Sub:
         Exit Sub
 L1:
         Call ErrorProc("cmdChangePrinter_Click")
-        Resume Next
+        Resume Exit_Sub
     End Sub
 
     ''' <summary>
