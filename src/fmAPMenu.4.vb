@@ -149,6 +149,8 @@ Partial Public Class fmAPMenu
                     'VIP
                 Case "VIP101", "APV101" : obj = cmdVIP101
                 Case "VIP201", "APV201" : obj = cmdVIP201
+                Case "VIP202" : obj = cmdVIP202
+                Case "VIP203" : obj = cmdVIP203
                     'BHQ
                 Case "BHQ0601", "AP601" : obj = cmdBHQ0601
                 Case "BHQ0611", "AP611" : obj = cmdBHQ0611
