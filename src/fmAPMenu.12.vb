@@ -208,7 +208,7 @@ ErrExit:
         Return bOK
 ErrHand:
         ErrorProc("CountInvEFile")
-        Resume Next
+        Resume ErrExit
     End Function
 
     Private Sub chkUseKPortSrv_CheckedChanged(sender As Object, e As EventArgs) Handles chkUseKPortSrv.CheckedChanged
