@@ -140,8 +140,7 @@ ErrorHandler:
         objFileInfo = My.Computer.FileSystem.GetFileInfo(lsAppPath & "\" & lsEXEName)
         Dim vFileDate As Object = objFileInfo.CreationTime
 
-        Dim objToolTip As ToolTip
-        objToolTip = New ToolTip
+        Static objToolTip As New ToolTip
         objToolTip.SetToolTip(lblProgID, CStr(vFileDate))
 EndSub:
         On Error Resume Next

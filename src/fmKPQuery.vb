@@ -419,7 +419,7 @@ ErrorHandler:
     fileName = System.IO.Path.GetFileName(vAssemblyPath)
     vFileInfo = My.Computer.FileSystem.GetFileInfo(filePath & "\" & fileName)
     Dim vMsg As Object = vFileInfo.CreationTime
-    Dim vToolTips As New ToolTip()
+    Static vToolTips As New ToolTip()
     vToolTips.SetToolTip(Me.lblProgID, vMsg)
 
 ExitHere:

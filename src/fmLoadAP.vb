@@ -218,8 +218,8 @@ L1:
 
         myFile = My.Computer.FileSystem.GetFileInfo(ePath & "\" & fileName1)
         Dim creationTime1 = myFile.CreationTime
-        Dim oTip As New ToolTip
-        ' A new ToolTip is made on each click. It shows the executable's creation time in place of
+        Static oTip As New ToolTip
+        ' One ToolTip is kept for the label. It shows the executable's creation time in place of
         ' App.UpdateDate.
         oTip.SetToolTip(Me.lblProgID, creationTime1)
 L0:

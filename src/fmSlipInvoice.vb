@@ -97,14 +97,14 @@ L1:
         On Error GoTo L1
         Dim vPath As String, vEXEName As String, vFileInfo As System.IO.FileInfo
         Dim vStr
-        Dim lvToolTip As ToolTip
+        Static lvToolTip As ToolTip
         vPath = System.Windows.Forms.Application.StartupPath
         vEXEName = System.Reflection.Assembly.GetExecutingAssembly.Location
         vEXEName = System.IO.Path.GetFileName(vEXEName)
         vFileInfo = My.Computer.FileSystem.GetFileInfo(vPath + "\" + vEXEName)
         ' On click, the tooltip is replaced with the executable's creation time.
         vStr = vFileInfo.CreationTime
-        lvToolTip = New ToolTip
+        If lvToolTip Is Nothing Then lvToolTip = New ToolTip
         lvToolTip.SetToolTip(Me.lblTable, vStr)
 L0:
         On Error Resume Next

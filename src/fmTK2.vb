@@ -183,7 +183,7 @@ ErrHand:
 
         fiCurrent = My.Computer.FileSystem.GetFileInfo(System.Windows.Forms.Application.StartupPath & "\" & System.IO.Path.GetFileName(System.Reflection.Assembly.GetExecutingAssembly.Location))
 
-        Dim wToolTip As New ToolTip()
+        Static wToolTip As New ToolTip()
         wToolTip.SetToolTip(Me.lblProgID, fiCurrent.CreationTime)
 
 Finished:

@@ -148,7 +148,7 @@ Exception:
         strFile = IO.Path.GetFileName(strFullPathName)
         Dim myFileInfo As FileInfo = My.Computer.FileSystem.GetFileInfo(strPath & "\" & strFile)
         Dim dd = myFileInfo.CreationTime
-        Dim ttx As New ToolTip
+        Static ttx As New ToolTip
         ttx.SetToolTip(lblProgID, dd)
 
 

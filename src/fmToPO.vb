@@ -200,7 +200,7 @@ L1:
         Dim myFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(startupPath & "\" & executableName)
         Dim res As Object = myFileInfo.CreationTime
 
-        Dim tooltip As New ToolTip()
+        Static tooltip As New ToolTip()
 
         Call tooltip.SetToolTip(Me.lblProgID, res)
 L0:

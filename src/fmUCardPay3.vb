@@ -1441,7 +1441,7 @@ L1:
         loEXE = My.Computer.FileSystem.GetFileInfo(lsPath & "\" & lsExeName)
 
         Dim lvDateTime As Object = loEXE.CreationTime
-        Dim tip As New ToolTip
+        Static tip As New ToolTip
         tip.SetToolTip(lblProgID, lvDateTime)
 
 L0:

@@ -329,7 +329,7 @@ L1:
         Dim fileName As String = System.IO.Path.GetFileName(filePath)
         Dim fi As FileInfo = My.Computer.FileSystem.GetFileInfo(folderName + "\" + fileName)
         Dim cTime As Object = fi.CreationTime
-        Dim toolTip1 As New ToolTip()
+        Static toolTip1 As New ToolTip()
         toolTip1.SetToolTip(lblProgID, cTime)
 
 L0:
