@@ -879,7 +879,7 @@ ErrorHandler:
         Dim lvDestDIR, lvDestDIR0, lvFEX, lvFN, lvMsg
         On Error GoTo ErrorHandler
 
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then GoTo EndSub
         lvDestDIR = FolderBrowserDialog1.SelectedPath
 
         ' If the dialog is cancelled or the path does not exist, nothing is renamed or written.
