@@ -57,12 +57,14 @@ Err_Handler:
         ' This path must be built the same way as in cmdSelectImage_Click, or a saved picture will
         ' not be found here.
         lsFileName = AddBackslash(txtImageDir.Text, "\") & Trim(txtItemCode.Text) & ".jpg"
+        Dim prevImg As Image = picImage.Image
         If IO.File.Exists(lsFileName) Then
             Dim img As System.Drawing.Image = bmBase.LoadImageFromFile(lsFileName)
             picImage.Image = img
         Else
             picImage.Image = Nothing
         End If
+        If prevImg IsNot Nothing Then prevImg.Dispose()
         Me.ShowDialog()
         ShowForm = True
 Ext_Handler:
