@@ -1116,7 +1116,7 @@ ErrHandler:
             If chkPrintIC.Checked Then '列印交易憑據勾選時才列印
                 PrintICTxn(vCustNo, TXNTYPE_ADDAMT, True, vTxnAmt, vBonusAmt2, txtOrderPID.Text)
             End If
-            moCntCust.SQL = " update cust set TBonusAmt =  " & vBonusAmt2 & " where custno = " & QuotStr(vCustNo)
+            moCntCust.SQL = " update cust set TBonusAmt = TBonusAmt + " & vTxnAmt & " where custno = " & QuotStr(vCustNo)
             moCntCust.Execute()
 
             vMsg = "成功自卡片上加值" & vTxnAmt & "元" & vbCrLf & vbCrLf
@@ -1225,7 +1225,7 @@ ErrHandler:
             If chkPrintIC.Checked Then
                 PrintICTxn(vCustNo, psTxnType, False, piTxnPoint, vNewPoint, txtOrderPID.Text)
             End If
-            moCntCust.ExecuteP("update cust set TPoint = ? where custno = ?", vNewPoint, vCustNo)
+            moCntCust.ExecuteP("update cust set TPoint = TPoint + ? where custno = ?", vNewPoint - vTPoint, vCustNo)
 
             vMsg = "成功自卡片上" & psTxnType & piTxnPoint & "點" & vbCrLf & vbCrLf
             vMsg += psTxnType & "前點數為" & vTPoint & "點" & vbCrLf & vbCrLf
