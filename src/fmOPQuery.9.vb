@@ -335,9 +335,7 @@ NextRec:
         Exit Sub
 ErrorHandler:
         ErrorProc("PrintPayTypeSum")
-        ' Resume Next carries on after the failing statement, so a failed query can still leave a
-        ' partly printed summary.
-        Resume Next
+        Exit Sub
     End Sub
 
 
