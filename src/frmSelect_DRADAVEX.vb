@@ -83,7 +83,7 @@ L1:
         Dim lsMsg As String = ""
 
         mSelectedRows.Clear()
-        mbMultiple = False
+        mbMultiple = True
 
         PickCode = ""
         PickDscp = ""
