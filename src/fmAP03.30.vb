@@ -430,14 +430,14 @@ ErrorHandler:
                 Exit Sub
             End If
             lcPrice1 = ValFS(lsMsg1)
+        Else
+            ' A picked code such as "80%" becomes 80, so the new unit price is that share of the
+            ' original. For example, 150 * 80 / 100 = 120.
+            lsDiscType = Replace(lsDiscType, "%", "")
+            leDiscountType = Val(lsDiscType)
+
+            lcPrice1 = (lcPrice * leDiscountType) / 100
         End If
-
-        ' A picked code such as "80%" becomes 80, so the new unit price is that share of the
-        ' original. For example, 150 * 80 / 100 = 120.
-        lsDiscType = Replace(lsDiscType, "%", "")
-        leDiscountType = Val(lsDiscType)
-
-        lcPrice1 = (lcPrice * leDiscountType) / 100
         lcPrice1 = RoundDiscount(lcPrice1, mvDiscountRound)
 
         lsPriceType = "D"
