@@ -227,6 +227,48 @@ Public Class PosSaleTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Checkout_AmountDueKeyedHigher_IsChargedWithTheRaiseAsOverpayment()
+        Dim loPOS As Form = Nothing
+        Dim lsCheckNo As String = ""
+        Try
+            loPOS = OpenPOS("A3")
+            RingUp(loPOS, "炒飯")
+            DirectCast(Ctl(loPOS, "cmdShowCheck"), Button).PerformClick()
+            ' 應收金額 raised from 120 to 150: the 30 is kept as 溢收 and the cash follows.
+            Drive(Sub() DirectCast(Ctl(loPOS, "cmdCheckAmt"), Button).PerformClick(), Function(f) KeyIn(f, "150"))
+            Assert.Equal("150", Ctl(loPOS, "lblCheckAmt").Text)
+            Assert.Equal(30D, CDec(Ctl(loPOS, "lblTax").Tag))
+
+            Drive(Sub() DirectCast(Ctl(loPOS, "cmdCheck"), Button).PerformClick(), Function(f) PickTable(f, "A3"))
+            lsCheckNo = Mid(gvNoByDate, 3) & Format(LastNo("CK", gvNoByDate), "0000")
+            Dim rs = goFC.ExecuteP("select checkamt, tax, cashamt from ocheck where checkno = ?", lsCheckNo)
+            Assert.Equal(150D, CDec(rs("CheckAmt")))
+            Assert.Equal(30D, CDec(rs("Tax")))
+            Assert.Equal(150D, CDec(rs("CashAmt")))
+        Finally
+            If loPOS IsNot Nothing Then loPOS.Close()
+            DeleteCheck(lsCheckNo)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FreeItem_SetThenUndone_CountsTheItemInTheTotalAgain()
+        Dim loPOS As Form = Nothing
+        Try
+            loPOS = OpenPOS("A3")
+            RingUp(loPOS, "炒飯")
+            DirectCast(Ctl(loPOS, "fgTmp"), C1.Win.C1FlexGrid.Classic.C1FlexGridClassic).Row = 1
+            ' 招待 with the first reason offered, then 招待 again on the same line takes it back.
+            Drive(Sub() ClickHidden(Ctl(loPOS, "cmdFree")))
+            Assert.Equal(0D, CDec(Ctl(loPOS, "lblOrderAmt").Tag))
+            Drive(Sub() ClickHidden(Ctl(loPOS, "cmdFree")))
+            Assert.Equal(120D, CDec(Ctl(loPOS, "lblOrderAmt").Tag))
+        Finally
+            If loPOS IsNot Nothing Then loPOS.Close()
+        End Try
+    End Sub
+
     Private Sub RestoreSetting(ByVal psSection As String, ByVal psKey As String, ByVal psOld As String)
         If psOld <> "" Then
             SaveSetting("AP7", psSection, psKey, psOld)

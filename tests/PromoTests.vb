@@ -45,4 +45,40 @@ Public Class PromoTests
             DeleteCheck(lsCheckNo)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub CashSale_BuyTwoAtARate_AndAFixedDiscountWithNoStep_TakeTheRightAmounts()
+        Dim lsOldType2 As String = ""
+        Dim lbHadType2 As Boolean = goFC.GetParamValue("CalcPromoType2", lsOldType2)
+        Dim loPOS As Form = Nothing
+        Dim lsCheckNo As String = ""
+        Try
+            goFC.SetParamValue("CalcPromo", "Y")
+            ' Two 炒飯 at 80% of their sum (240 - 192); then 30 off the bill, once, as MatchQty is 0.
+            Dim lsSQL As String = "insert into promol2 (promoname, promotype, checkitem, matchitem, matchqty, pricecode, pdateb, pdatee) values (?, ?, ?, ?, ?, ?, ?, ?)"
+            goFC.ExecuteP(lsSQL, "T兩件八折", "JJ", "炒飯", "炒飯", "2", "0.8", gOPDate, gOPDate)
+            goFC.ExecuteP(lsSQL, "T折30", "TD", "TOTAL", "", "0", "-30", gOPDate, gOPDate)
+            loPOS = OpenPOS("A1")
+            RingUp(loPOS, "炒飯")
+            RingUp(loPOS, "炒飯")
+
+            Drive(Sub() DirectCast(Ctl(loPOS, "cmdCashCheck"), Button).PerformClick(),
+                  Function(f) KeyIn(f, "300") OrElse PickTable(f, "A1"))
+
+            lsCheckNo = Mid(gvNoByDate, 3) & Format(LastNo("CK", gvNoByDate), "0000")
+            Assert.Equal(162D, CDec(goFC.ExecuteP("select checkamt from ocheck where checkno = ?", lsCheckNo)(0)))
+            Dim rs = goFC.ExecuteP("select itemname, amt from orderi where refcheckno = ? and amt < 0 order by itemname", lsCheckNo)
+            Assert.Equal("T兩件八折", rs(0))
+            Assert.Equal(-48D, CDec(rs(1)))
+            rs.MoveNext()
+            Assert.Equal("T折30", rs(0))
+            Assert.Equal(-30D, CDec(rs(1)))
+        Finally
+            If loPOS IsNot Nothing Then loPOS.Close()
+            goFC.ExecuteP("delete from promol2 where promoname like 'T%'")
+            goFC.ExecuteP("delete from xxparam where paramid = 'CalcPromo'")
+            If Not lbHadType2 Then goFC.ExecuteP("delete from xxparam where paramid = 'CalcPromoType2'")
+            DeleteCheck(lsCheckNo)
+        End Try
+    End Sub
 End Class
