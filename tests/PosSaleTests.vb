@@ -15,11 +15,15 @@ Public Module PosDrive
     Public Function Drive(ByVal pAction As Action, Optional ByVal pAnswer As Func(Of Form, Boolean) = Nothing) As List(Of String)
         Dim loTexts As New List(Of String)
         Dim loBusy As New HashSet(Of Form)
+        Dim loSeen As New HashSet(Of Form)
         Dim loTimer As New Timer With {.Interval = 100}
         AddHandler loTimer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                     If Not f.Visible OrElse Not f.Modal OrElse loBusy.Contains(f) Then Continue For
+                    ' Answered from a later tick than the one that first saw it, after the idle on which
+                    ' bmBase.EndModalOnHide takes the dialog, so that hiding it ends it as Windows does.
+                    If loSeen.Add(f) Then Continue For
                     loBusy.Add(f)
                     loTexts.Add(DialogText(f))
                     ' Answered from the message loop, so a dialog the answer opens is answered too.

@@ -51,10 +51,13 @@ Public Class StartLoginTests
     Private Function DriveLogin(ByVal pAction As Action, ByVal ParamArray paTries() As String) As List(Of String)
         Dim loShown As New List(Of String)
         Dim lnTry As Integer = 0
+        Dim loSeen As New HashSet(Of Form)
         Dim loTimer As New Timer With {.Interval = 150}
         AddHandler loTimer.Tick,
             Sub()
                 Dim loOpen = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.Modal).ToList()
+                ' As in PosDrive.Drive, a dialog is answered from a later tick than the one that first saw it.
+                If loOpen.Where(Function(f) loSeen.Add(f)).ToList().Count > 0 Then Return
                 Dim loMsg = loOpen.FirstOrDefault(Function(f) Not TypeOf f Is fmAPLogin)
                 If loMsg IsNot Nothing Then
                     loShown.Add(If(loMsg.Controls.Find("lblMsg", True).FirstOrDefault()?.Text, loMsg.Text))

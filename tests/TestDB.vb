@@ -49,10 +49,11 @@ Public Module TestDB
     ''' </summary>
     Public Function Answer(ByVal pAction As Action, Optional ByVal pbYes As Boolean = True) As List(Of String)
         Dim loTexts As New List(Of String)
+        Dim loSeen As New HashSet(Of Form)
         Dim loTimer As New Timer With {.Interval = 100}
         AddHandler loTimer.Tick, Sub()
                                      For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                         If Not f.Visible OrElse Not f.Modal Then Continue For
+                                         If Not f.Visible OrElse Not f.Modal OrElse loSeen.Add(f) Then Continue For
                                          Dim lbl = f.Controls.Find("lblMsg", True).FirstOrDefault()
                                          loTexts.Add(If(lbl Is Nothing, f.Text, lbl.Text))
                                          Dim btn = f.Controls.Find(If(pbYes, "cmdOK", "cmdCancel"), True).FirstOrDefault()
