@@ -541,15 +541,15 @@ L1:
         If Not eFTP.GetFile(gWorkDir, "DDMenu_" & bmBK3.gStoreID & ".TXT", Nothing, "") Then
             eList = _T("雲下載失敗:") & eFile
             WriteLog(eList)
+            eLocalFName = ""
         Else
             eList = _T("雲備份OK: ") & gWorkDir & "\" & eFile
             WriteLog(eList)
         End If
 L0:
         eFTP.Close()
-        ' Whether the restore runs depends only on this file existing. A failed GetFile, or a
-        ' server folder error that jumps to L0, still goes on to load any DDMenu file already
-        ' sitting in gWorkDir.
+        ' Whether the restore runs depends only on this file existing. A failed GetFile clears
+        ' the path, so an older DDMenu file already sitting in gWorkDir is not loaded.
         If Not FileExists(eLocalFName) Then
             eList = _T("雲下載檔案錯誤:") & eLocalFName
             frmMsg.ShowMsg(eList, "", False)
