@@ -23,13 +23,13 @@ Partial Public Class fmAP03
         Dim vRow As Integer
         vRow = fgTmp.Row
 
-        lRNo = ValFS(fgTmp(vRow, FGTMP_RNo))
-
         If vRow < 1 Then
             sMITEM = _T("請選擇墨攻禮券退單", "")
             frmMsg.ShowMsg(sMITEM, "", False)
             Exit Sub
         End If
+
+        lRNo = ValFS(fgTmp(vRow, FGTMP_RNo))
 
         ' A row with no RNo has not been saved to ORDERI yet, so there is nothing to cancel.
         If lRNo < 1 Then
@@ -68,7 +68,9 @@ Partial Public Class fmAP03
         vSQL = vSQL & ",UpdDate=" & goFC.GetDateString
         vSQL = vSQL & " WHERE RNO =" & QuotStr(lRNo, False)
         vSQL = vSQL & " AND OPDate is NULL"
-        goFC.Execute(vSQL, 0)
+        Dim lRows As Integer
+        goFC.Execute(vSQL, lRows)
+        If lRows = 0 Then GoTo Exit_Renamed
 
         ' The grid row is zeroed to match the Qty=0 and Amt=0 written to ORDERI.
         fgTmp(vRow, 3) = 0
@@ -118,7 +120,9 @@ Err_Renamed:
                     vSQL = vSQL & ",UpdDate=" & goFC.GetDateString
                     vSQL = vSQL & "WHERE RNO =" & QuotStr(lRNo, False)
                     vSQL = vSQL & " AND OPDate is NULL"
-                    goFC.Execute(vSQL, 0)
+                    Dim lRows As Integer
+                    goFC.Execute(vSQL, lRows)
+                    If lRows = 0 Then GoTo Exit_Renamed
                 End If
 
                 fgTmp(vRow, 3) = 0

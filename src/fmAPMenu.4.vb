@@ -135,6 +135,7 @@ Partial Public Class fmAPMenu
                 Case "BK0401", "AP401" : obj = cmdBK0401
                 Case "BKPO", "AP402" : obj = cmdBKPO
                 Case "BK0403", "AP403" : obj = cmdBK0403
+                Case "ID0103" : obj = cmdID0103
                 Case "ID0104", "APS04" : obj = cmdID0104
                 Case "BKSQLBACKUP" : obj = cmdBKSQLbackup
                 Case "BK0011", "AP011" : obj = cmdBK0011
@@ -148,6 +149,8 @@ Partial Public Class fmAPMenu
                     'VIP
                 Case "VIP101", "APV101" : obj = cmdVIP101
                 Case "VIP201", "APV201" : obj = cmdVIP201
+                Case "VIP202" : obj = cmdVIP202
+                Case "VIP203" : obj = cmdVIP203
                     'BHQ
                 Case "BHQ0601", "AP601" : obj = cmdBHQ0601
                 Case "BHQ0611", "AP611" : obj = cmdBHQ0611

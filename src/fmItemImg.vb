@@ -57,12 +57,14 @@ Err_Handler:
         ' This path must be built the same way as in cmdSelectImage_Click, or a saved picture will
         ' not be found here.
         lsFileName = AddBackslash(txtImageDir.Text, "\") & Trim(txtItemCode.Text) & ".jpg"
+        Dim prevImg As Image = picImage.Image
         If IO.File.Exists(lsFileName) Then
             Dim img As System.Drawing.Image = bmBase.LoadImageFromFile(lsFileName)
             picImage.Image = img
         Else
             picImage.Image = Nothing
         End If
+        If prevImg IsNot Nothing Then prevImg.Dispose()
         Me.ShowDialog()
         ShowForm = True
 Ext_Handler:
@@ -132,7 +134,9 @@ Err_Handler:
             Dim sNewFileName As String
             strFileName = fd.FileName
             oldbit = bmBase.LoadImageFromFile(strFileName)
+            Dim prevImg As Image = picImage.Image
             picImage.Image = oldbit
+            If prevImg IsNot Nothing Then prevImg.Dispose()
             ' Read before resizing, because the new Bitmap would not carry the source's format.
             Dim tmpFormat As ImageFormat = oldbit.RawFormat
             iViewWd = 800
@@ -146,13 +150,14 @@ Err_Handler:
                 File.Delete(sNewFileName)
             End If
             tmpImg.Save(sNewFileName, tmpFormat)
+            tmpImg.Dispose()
         End If
 Ext_Handler:
         On Error Resume Next
         Exit Sub
 Err_Handler:
         ErrorProc("cmdSelectImage_Click")
-        Resume Next
+        Resume Ext_Handler
     End Sub
 
 End Class

@@ -140,8 +140,7 @@ ErrorHandler:
         objFileInfo = My.Computer.FileSystem.GetFileInfo(lsAppPath & "\" & lsEXEName)
         Dim vFileDate As Object = objFileInfo.CreationTime
 
-        Dim objToolTip As ToolTip
-        objToolTip = New ToolTip
+        Static objToolTip As New ToolTip
         objToolTip.SetToolTip(lblProgID, CStr(vFileDate))
 EndSub:
         On Error Resume Next
@@ -357,6 +356,8 @@ ErrorHandler:
         pItem.PTimeB = txtPTimeB.Text
         pItem.PTimeE = txtPTimeE.Text
         pItem.CustType = txtCustType.Text
+        pItem.ItemName = txtItemName.Text
+        pItem.ItemCode = txtItemCode.Text
         pItem.SpecialPrice = txtSpecialPrice.Text
         pItem.DiscountRate = txtDiscountRate.Text
         pItem.UserID = gUserID
@@ -876,8 +877,9 @@ ErrorHandler:
     Private Sub cmdExportData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExportData.Click
         Dim lrs As FitsRS
         Dim lvDestDIR, lvDestDIR0, lvFEX, lvFN, lvMsg
+        On Error GoTo ErrorHandler
 
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then GoTo EndSub
         lvDestDIR = FolderBrowserDialog1.SelectedPath
 
         ' If the dialog is cancelled or the path does not exist, nothing is renamed or written.
@@ -893,9 +895,9 @@ ErrorHandler:
         lvFEX = Dir(AddBackslash(lvDestDIR, "\") & "PP" & "*.txt", vbNormal)
         Do While Not lvFEX = ""
             lvFN = AddBackslash(lvDestDIR, "\") & lvFEX
-            lvDestDIR0 = GetFileNameNoExt(lvFN) & ".bak"
-            If FileExists(CStr(lvDestDIR0)) Then
-                Kill(CStr(lvDestDIR0))
+            lvDestDIR0 = GetFileNameNoExt(CStr(lvFEX)) & ".bak"
+            If FileExists(CStr(AddBackslash(lvDestDIR, "\") & lvDestDIR0)) Then
+                Kill(CStr(AddBackslash(lvDestDIR, "\") & lvDestDIR0))
             End If
             My.Computer.FileSystem.RenameFile(CStr(lvFN), CStr(lvDestDIR0))
             DoEvents()
