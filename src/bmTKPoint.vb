@@ -38,9 +38,10 @@ Module bmTKPoint
         If mvTKHost = "S" Or mvTKHost = "(LOCAL)" Then
             vCntStr = gCntStr
         Else
+            ' The login is read from params TKPointUID and TKPointPWD, whose defaults are the built-in one.
             vCntStr = "DRIVER={PostgreSQL Unicode};DATABASE=BHQ;" &
                       "SERVER=" & mvTKHost & ";" &
-                      "PORT=5432;UID=IDSA;PWD=YOUR_PASSWORD;"
+                      "PORT=5432;UID=" & goFC.Param("TKPointUID", "IDSA") & ";PWD=" & goFC.Param("TKPointPWD", "YOUR_PASSWORD") & ";"
         End If
 
         moFC = New FitsConnection(vCntStr)

@@ -683,7 +683,8 @@ ErrHand:
             DoEvents()
         End If
         Dim vDS As String = ""
-        vDS = "DRIVER={PostgreSQL Unicode};DATABASE=BHQ;SERVER=" & mvTKHost & ";PORT=5432;UID=db_user;PWD=db_password;"
+        ' The login is read from params TKHostUID and TKHostPWD, whose defaults are the built-in one.
+        vDS = "DRIVER={PostgreSQL Unicode};DATABASE=BHQ;SERVER=" & mvTKHost & ";PORT=5432;UID=" & goFC.Param("TKHostUID", "db_user") & ";PWD=" & goFC.Param("TKHostPWD", "db_password") & ";"
         If (mvTKHost = "S") Or (mvTKHost = "(LOCAL)") Then
             vDS = gDS
         End If
