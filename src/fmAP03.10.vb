@@ -403,6 +403,8 @@ gotData:
                 ' sPriceCap here is still the caller's unit, since this branch never reads a unit
                 ' from the scale.
                 If sPriceCap = "兩" Then
+                    ' A tael is 0.0375 kg, rounded as for 斤; a reading of 0.15 becomes 4.
+                    vWeight = Int(Val(Mid(sNum(0), 2)) / 0.0375 * 100 + 0.5) / 100
                 ElseIf sPriceCap = "斤" Then
                     ' Divides the reading by 0.6 and rounds half up to two decimals; a reading of
                     ' 1.5 becomes 2.5.
