@@ -434,10 +434,9 @@ Err_Renamed:
         End If
         If mvCashTypeAmt > 0 Then '200812
             ' Recomputes cash as whatever the payment columns leave of the check total. For
-            ' example, a check of 1000 with 600 on payment 1 leaves 400 cash. Pay1 holds the new
-            ' entry only when payment type 1 is cash; otherwise it is still 0 from the reset
-            ' above.
-            CashAmt = CheckAmt - (Pay1 + Pay2 + Pay3 + Pay4)
+            ' example, a check of 1000 with 600 on payment 1 leaves 400 cash. Payment 1's new
+            ' entry counts whatever its type.
+            CashAmt = CheckAmt - (CDec(lblPayAmt1.Tag) + Pay2 + Pay3 + Pay4)
             lblCashAmt.Tag = CashAmt
             lblCashAmt.Text = CashAmt
         End If

@@ -75,7 +75,7 @@ Partial Public Class fmAP03
             End If
         End If
 
-        ' Only a cash-type slot puts its new value into the remainder sum below.
+        ' Only a cash-type slot sets mvCashTypeAmt, which turns on the remainder sum below.
         If lsType1 = "CASH" Then
             lcPayAmt2 = lblPayAmt2.Tag
             mvCashTypeAmt = lcPayAmt2
@@ -84,7 +84,7 @@ Partial Public Class fmAP03
         If mvCashTypeAmt > 0 Then
             ' Example: bill 100, pay1 30, cash-type pay2 50 gives cash 20. An overpayment makes
             ' cash negative.
-            lcCashAmt = lcCheckAmt - (lcPayAmt1 + lcPayAmt2 + lcPayAmt3 + lcPayAmt4)
+            lcCashAmt = lcCheckAmt - (lcPayAmt1 + CDec(lblPayAmt2.Tag) + lcPayAmt3 + lcPayAmt4)
             lblCashAmt.Tag = lcCashAmt
             lblCashAmt.Text = lcCashAmt
         End If
@@ -164,7 +164,7 @@ ErrorHandler:
         End If
 
         If mvCashTypeAmt > 0 Then
-            lcCashAmt = lcCheckAmt - (lcPayAmt1 + lcPayAmt2 + lcPayAmt3 + lcPayAmt4)
+            lcCashAmt = lcCheckAmt - (lcPayAmt1 + lcPayAmt2 + CDec(lblPayAmt3.Tag) + lcPayAmt4)
             lblCashAmt.Tag = lcCashAmt
             lblCashAmt.Text = lcCashAmt
         End If
@@ -250,7 +250,7 @@ ErrorHandler:
         End If
 
         If mvCashTypeAmt > 0 Then
-            lcCashAmt = lcCheckAmt - (lcPayAmt1 + lcPayAmt2 + lcPayAmt3 + lcPayAmt4)
+            lcCashAmt = lcCheckAmt - (lcPayAmt1 + lcPayAmt2 + lcPayAmt3 + CDec(lblPayAmt4.Tag))
             lblCashAmt.Tag = lcCashAmt
             lblCashAmt.Text = lcCashAmt
         End If

@@ -273,6 +273,25 @@ Public Class PosSaleTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Payment_CashTypeVoucherThenCard_LeavesTheRestAsCash()
+        Dim loPOS As Form = Nothing
+        goFC.ExecuteP("update xxcode set remark = 'CASH' where codetype = 'PayType' and code = '2'")
+        Try
+            loPOS = OpenPOS("A3")
+            RingUp(loPOS, "炒飯")
+            DirectCast(Ctl(loPOS, "cmdShowCheck"), Button).PerformClick()
+            ' 禮券 (pay type 2, a cash type) 30 leaves 90 cash; 信用卡 (pay type 1) 50 then leaves 40.
+            Drive(Sub() DirectCast(Ctl(loPOS, "cmdPayAmt2"), Button).PerformClick(), Function(f) KeyIn(f, "30"))
+            Assert.Equal(90D, CDec(Ctl(loPOS, "lblCashAmt").Tag))
+            Drive(Sub() DirectCast(Ctl(loPOS, "cmdPayAmt1"), Button).PerformClick(), Function(f) KeyIn(f, "50"))
+            Assert.Equal(40D, CDec(Ctl(loPOS, "lblCashAmt").Tag))
+        Finally
+            goFC.ExecuteP("update xxcode set remark = '' where codetype = 'PayType' and code = '2'")
+            If loPOS IsNot Nothing Then loPOS.Close()
+        End Try
+    End Sub
+
     Private Sub RestoreSetting(ByVal psSection As String, ByVal psKey As String, ByVal psOld As String)
         If psOld <> "" Then
             SaveSetting("AP7", psSection, psKey, psOld)
