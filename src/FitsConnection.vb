@@ -11,6 +11,7 @@ Imports System.Text
 Public Class FitsConnection
     Private moCnt As ADODB.Connection
     Private msCntStr As String = ""
+    Private mbTrans As Boolean
 
     ''' <summary>The statement that Execute runs when it is handed an empty one.</summary>
     Public SQL As String = ""
@@ -80,13 +81,16 @@ Public Class FitsConnection
 
     Public Sub BeginTrans()
         moCnt.BeginTrans()
+        mbTrans = True
     End Sub
 
     Public Sub CommitTrans()
+        mbTrans = False
         moCnt.CommitTrans()
     End Sub
 
     Public Sub RollbackTrans()
+        mbTrans = False
         moCnt.RollbackTrans()
     End Sub
 
@@ -212,13 +216,18 @@ ErrorHandler:
         ErrorProc("LoadText:" & psFile)
     End Function
 
-    ''' <summary>Runs psSQL; False, with the error logged, when it fails.</summary>
+    ''' <summary>
+    ''' Runs psSQL; False, with the error logged, when it fails. Within a transaction the row
+    ''' runs under a savepoint, so a failed row leaves the transaction going, as outside one.
+    ''' </summary>
     Private Function TryExecute(ByVal psSQL As String, ByVal paValues() As Object) As Boolean
         Try
+            If mbTrans Then Execute("SAVEPOINT LoadRow")
             ExecuteP(psSQL, paValues)
             Return True
         Catch ex As Exception
             WriteLog("LoadText: " & ex.Message)
+            If mbTrans Then Execute("ROLLBACK TO SAVEPOINT LoadRow")
             Return False
         End Try
     End Function

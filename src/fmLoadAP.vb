@@ -286,6 +286,8 @@ L1:
                     End Select
                     ' The grid name is used both as the table name in this DELETE and as the file
                     ' base name, so each row must match an existing table and a file "<name>.TXT".
+                    ' The DELETE and the load are one transaction, so a failed load keeps the old rows.
+                    goFC_IDMENU.BeginTrans()
                     vSQL = "DELETE FROM " & eList
                     goFC_IDMENU.Execute(vSQL, vRecAffected)
                     lblMsg.Text = eList & _T("資料清除筆數:") & vRecAffected
@@ -293,6 +295,9 @@ L1:
                     '--清除檔案, 載入檔案
                     If Not goFC_IDMENU.LoadText(eFile, eList, eLines, vRecAffected, System.Text.Encoding.Default) Then
                         eCheck = _T("轉置失敗")
+                        goFC_IDMENU.RollbackTrans()
+                    Else
+                        goFC_IDMENU.CommitTrans()
                     End If
                 End If
 L0:
@@ -311,6 +316,7 @@ L0:
         End With
 L99:
         On Error Resume Next
+        goFC_IDMENU.RollbackTrans()
         Exit Sub
 L1:
         bmBase.ErrorProc("fmLoadAP_cmdLoadMenu_Click")
@@ -380,9 +386,10 @@ L1:
                         End If
                         eRtnCode = 1
                     Else
-                        ' The table is emptied before LoadText runs, and nothing here puts the old
-                        ' rows back when LoadText fails. The row then shows the failure while the
-                        ' table has already lost its previous rows.
+                        ' The table is emptied before LoadText runs, in one transaction with the
+                        ' load, so when LoadText fails the rollback puts the old rows back and the
+                        ' row shows the failure.
+                        goFC_IDMENU.BeginTrans()
                         bmADODB.vSQL = "DELETE FROM " & eList
                         goFC_IDMENU.Execute(bmADODB.vSQL, bmADODB.vRecAffected)
                         lblMsg.Text = eList & _T("資料清除筆數") & ":" & bmADODB.vRecAffected
@@ -390,6 +397,9 @@ L1:
                         '--清除檔案, 載入檔案
                         If Not goFC_IDMENU.LoadText(eFile, eList, eRtnCode, bmADODB.vRecAffected, System.Text.Encoding.Default) Then
                             eStr = _T("轉置失敗")
+                            goFC_IDMENU.RollbackTrans()
+                        Else
+                            goFC_IDMENU.CommitTrans()
                         End If
                     End If
                 End If
@@ -407,6 +417,7 @@ L1:
         End With
 L0:
         On Error Resume Next
+        goFC_IDMENU.RollbackTrans()
         Exit Sub
 L1:
         bmBase.ErrorProc("cmdEXEC_Click")
@@ -700,8 +711,9 @@ L2:
             GoTo L0
         End If
 
-        ' Same order as the batch load: the DELETE runs before LoadText and is not undone if the
+        ' Same order as the batch load: the DELETE runs before LoadText, and is rolled back if the
         ' load fails.
+        goFC_IDMENU.BeginTrans()
         bmADODB.vSQL = "DELETE FROM " & eList
         goFC_IDMENU.Execute(bmADODB.vSQL, bmADODB.vRecAffected)
         lblMsg.Text = eList & _T("資料清除筆數") & ":" & bmADODB.vRecAffected
@@ -710,6 +722,9 @@ L2:
         eStr = ""
         If Not goFC_IDMENU.LoadText(eFile, eList, eLines, bmADODB.vRecAffected, System.Text.Encoding.Default) Then
             eStr = _T("轉置失敗")
+            goFC_IDMENU.RollbackTrans()
+        Else
+            goFC_IDMENU.CommitTrans()
         End If
 
         If eStr = "" Then
@@ -724,6 +739,7 @@ L2:
 
 L0:
         On Error Resume Next
+        goFC_IDMENU.RollbackTrans()
         Exit Sub
 L1:
         bmBase.ErrorProc("cmdLoadFile_Click")
