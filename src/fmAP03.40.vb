@@ -16,6 +16,7 @@ Partial Public Class fmAP03
         Dim lcPrice As Decimal
         Dim loRs As FitsRS
         Dim lsBillTime As String
+        Dim lbTrans As Boolean
 
         If mbInvVoidMode Then
             lsMsg = _T("發票重開模式不下能執行")
@@ -145,6 +146,10 @@ Partial Public Class fmAP03
 
             .ServType = ""
 
+            ' The transfer, the check number and the check are one transaction; while lbTrans is
+            ' True, EventExit rolls it back.
+            goFC.BeginTrans()
+            lbTrans = True
             If .AddNew(goFC) = False Then
                 lsMsg = _T("新增點單明細失敗")
                 frmMsg.ShowMsg(lsMsg, , False) : GoTo EventExit
@@ -226,6 +231,8 @@ Partial Public Class fmAP03
         vSQL = vSQL & " , UpdDate = " & goFC.GetDateString
         vSQL = vSQL & " Where TblName = " & QuotStr(msTblName)
         goFC.Execute(vSQL)
+        goFC.CommitTrans()
+        lbTrans = False
         '執行完畢
         lsMsg = loOC.CheckNo & "/" & msTblName & "-" & miTblSeq & "=>" & lsOrderPID
         Call WriteAPLog(App.EXEName, _T("併桌結帳"), lsMsg)
@@ -236,6 +243,7 @@ Partial Public Class fmAP03
         Call Me.Hide()
 EventExit:
         On Error Resume Next
+        If lbTrans Then goFC.RollbackTrans()
         Call cmdJoinCheck.Show()
         Me.Enabled = True
         Exit Sub
