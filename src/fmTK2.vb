@@ -595,6 +595,7 @@ ErrHand:
         ' Example: start "AB00120" with count 3 adds "AB00121" and "AB00122". Numbers already in
         ' the grid are not added again.
         For I = 1 To vCount - 1
+            vMemo = ""
             vTKNo = vTKNoBase & FixLenRightWith0(vCheckNoUB + I, 5)
             vIdx = fgTK.FindRow(vTKNo, 1, 1)
             If vIdx > 0 Then
@@ -1418,7 +1419,8 @@ ErrHand:
             txtTKCount.Text = 1
             txtTKAmt.Text = Val(txtTKPrice.Text) * 1
         Else
-            If Val(Trim(txtTKNoB.Text)) > Val(Trim(txtTKNoE.Text)) Then
+            ' Compared by running number as CalcTKCount does, so prefixed numbers compare too.
+            If CalcTKCount(Trim(txtTKNoB.Text), Trim(txtTKNoE.Text)) = 0 Then
                 vMsg = "起號不應該大於迄號"
                 frmMsg.ShowMsg(vMsg, "", False)
                 txtTKNoB.Focus()
@@ -1596,7 +1598,7 @@ NewNumber:
                 If mvTKFixedLens <> 0 Then
                     vIRec.TKNo = FixLenRightWith0(I, mvTKFixedLens)
                 Else
-                    vIRec.TKNo = I
+                    vIRec.TKNo = FixLenRightWith0(I, Len(vTKNoB))
                 End If
             End If
             If Not vIRec.AddNew(mCnt) Then

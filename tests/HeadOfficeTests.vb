@@ -54,6 +54,7 @@ Public Class HeadOfficeTests
     Public Sub Vouchers_SoldFromTheIssuedRange_ThenRedeemed_OutOfRangeRefused()
         Dim loHQ As New FitsConnection(HQ)
         Dim loTK As fmTK2 = TestDB.DefaultForm("fmTK2")
+        loHQ.ExecuteP("insert into tk_c (csno, tktype, tknob, tknoe) values ('CS0001', 'A1', '00100', '00199')")
         Try
             WithParam("TKHost", "127.0.0.1",
                 Sub()
@@ -64,6 +65,17 @@ Public Class HeadOfficeTests
                                         Function(f) Answer(f, loKeys, loTK, "cmdTKNoB", "cmdExec"))
                     Assert.Contains("找不到票券發行資料", loShown)
                     Assert.Equal(0, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkno = 'A00300'")(0)))
+                    ' A start after the end is refused by running number, prefix and all.
+                    loKeys = New Queue(Of String)({"A00192", "A00190"})
+                    loShown = Drive(Sub() Assert.False(loTK.ShowFormTS("A1-1", "餐券100", 100, liCount, lsNoB, lsNoE)),
+                                    Function(f) Answer(f, loKeys, loTK, "cmdTKNoB", "cmdSTKNoE", "cmdExec"))
+                    Assert.Contains("起號不應該大於迄號", loShown)
+                    Assert.Equal(0, CInt(loHQ.ExecuteP("select count(*) from tk_h where tknob = 'A00192'")(0)))
+                    ' A number with no prefix keeps its leading zeros.
+                    loKeys = New Queue(Of String)({"00105"})
+                    Drive(Sub() Assert.True(loTK.ShowFormTS("A1-1", "餐券100", 100, liCount, lsNoB, lsNoE)),
+                          Function(f) Answer(f, loKeys, loTK, "cmdTKNoB", "cmdExec"))
+                    Assert.Equal(1, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkno = '00105'")(0)))
 
                     ' A00190-A00192 sold: one batch and three tickets, priced from the item.
                     loKeys = New Queue(Of String)({"A00190", "A00192"})
@@ -74,19 +86,21 @@ Public Class HeadOfficeTests
                     Assert.Equal({"A1", "CS0001", "A00192", "3", "300"}, New String() {rs("TKType"), rs("CSNO"), rs("TKNoE"), CInt(rs("TKCount")), CInt(rs("TKAmt"))})
                     Assert.Equal(3, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkbatch = ? and tkno between 'A00190' and 'A00192' and tkprice = 100", rs("TKBatch"))(0)))
 
-                    ' Redeemed: A00190 and the next one through the count, and A00500, never issued.
-                    loKeys = New Queue(Of String)({"A00190", "2", "A00500"})
+                    ' Redeemed: A00191, then A00190 and the next two through the count (A00191 is not
+                    ' listed twice), and A00500, never issued.
+                    loKeys = New Queue(Of String)({"A00191", "A00190", "3", "A00500"})
                     loShown = Drive(Sub() Assert.True(loTK.ShowFormTU("A1-1", "餐券100抵用", liCount, lsNoB, lsNoE)),
-                                    Function(f) Answer(f, loKeys, loTK, "cmdTKNoB_1", "cmdInputTKCount", "cmdTKNoB_1", "cmdUse"))
+                                    Function(f) Answer(f, loKeys, loTK, "cmdTKNoB_1", "cmdTKNoB_1", "cmdInputTKCount", "cmdTKNoB_1", "cmdUse"))
                     Assert.Contains("有1張票券有問題，是否只要核銷沒有問題的票券", loShown)
                     Dim fgErr = DirectCast(Ctl(loTK, "fgErrTK"), C1FlexGridClassic)
                     Assert.Equal({"A00500", "票券號不合法"}, New String() {fgErr(1, 0), fgErr(1, 1)})
-                    Assert.Equal({"2", "A00190", "A00191"}, New String() {liCount, lsNoB, lsNoE})
-                    Assert.Equal(2, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkno between 'A00190' and 'A00192' and ustoreid = ? and tkdateu = ?", gStoreID, CDate(gOPDate))(0)))
+                    Assert.Equal({"3", "A00190", "A00192"}, New String() {liCount, lsNoB, lsNoE})
+                    Assert.Equal(3, CInt(loHQ.ExecuteP("select count(*) from tk_i where tkno between 'A00190' and 'A00192' and ustoreid = ? and tkdateu = ?", gStoreID, CDate(gOPDate))(0)))
                 End Sub)
         Finally
-            loHQ.ExecuteP("delete from tk_i where tkno between 'A00190' and 'A00192'")
-            loHQ.ExecuteP("delete from tk_h where tknob = 'A00190'")
+            loHQ.ExecuteP("delete from tk_i where tkno between 'A00190' and 'A00192' or tkno in ('00105', '105')")
+            loHQ.ExecuteP("delete from tk_h where tknob in ('A00190', '00105')")
+            loHQ.ExecuteP("delete from tk_c where tknob = '00100'")
         End Try
     End Sub
 
