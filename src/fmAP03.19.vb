@@ -5,8 +5,7 @@ Partial Public Class fmAP03
 
     '-----------------------------------------------------
     Private Sub AddOrderTmp(ByVal piTypeNo As Integer, psItemName As String, psBarCode As String)
-        ' Any runtime error jumps to Err_Handle, which logs it and resumes at the statement after
-        ' the one that failed, so later steps still run.
+        ' Any runtime error jumps to Err_Handle, which logs it and leaves without adding the item.
         On Error GoTo Err_Handle
         Dim li_i As Integer, li_Idx As Integer, ls_sql As String, ls_ItemType As String = ""
         Dim ls_AvailTime As String, ls_openCode As String, ls_RespMsg As String = ""
@@ -560,9 +559,7 @@ DoNothing:
         Exit Sub
 Err_Handle:
         bmBase.ErrorProc(gPOSID & "_AddOrderTmp")
-        ' Resume Next carries on after the failing statement instead of leaving the method, so the
-        ' item can still be added with partly filled fields.
-        Resume Next
+        Exit Sub
     End Sub
 
 End Class
