@@ -1503,6 +1503,13 @@ ErrorHandler:
             If Not mGroup.Save(goFC_IDMENU) Then
                 lblMsg.Text = _T("資料更新失敗", "") & "!!"
                 e.Cancel = True
+            ElseIf lsCol = "grpid" Then
+                ' The group's users, rights, cashier function marks and list entry follow it to
+                ' the new ID; the cell still holds the old one.
+                goFC_IDMENU.ExecuteP("update id_user set grpid = ? where grpid = ?", lsText, .Item(e.Row, e.Col))
+                goFC_IDMENU.ExecuteP("update id_right set grpid = ? where grpid = ?", lsText, .Item(e.Row, e.Col))
+                FitsDB.goFC.ExecuteP("update xxCode set CodeType = ? where upper(CodeType) = ?", lsText, .Item(e.Row, e.Col).ToUpper())
+                cboGroup.Items(cboGroup.Items.IndexOf(.Item(e.Row, e.Col))) = lsText
             End If
         End With
 ExitHandler:
@@ -1573,6 +1580,8 @@ ErrorHandler:
                 End If
             End If
         End With
+        ' A cancelled or empty prompt adds no group.
+        If loGrp.GrpID = "" Then Exit Sub
         ' This placeholder name can be edited in the grid afterwards.
         loGrp.GrpName = _T("群組名稱", "")
         If Not loGrp.Save(goFC_IDMENU) Then
@@ -1580,6 +1589,7 @@ ErrorHandler:
         Else
             mGridGrp.AddRow(loGrp.GrpID & vbTab & loGrp.GrpName)
             mGridGrp.RowData(mGridGrp.LastRow) = loGrp
+            cboGroup.Items.Add(loGrp.GrpID)
             ' Setting Row also raises fgGrp_AfterRowColChange, which reloads the users. mGroup is
             ' set explicitly either way.
             mGridGrp.Row = mGridGrp.LastRow
