@@ -323,6 +323,7 @@ L1:
         Dim vSeq
         Dim vShiftID, vShiftName
         Dim vRowIDX
+        Dim lbTrans As Boolean
 
         mbOK = False
 
@@ -385,9 +386,16 @@ L1:
                     frmMsg.ShowMsg(vMsg, "", False)
                     DoEvents()
                 End If
+                ' From here the new orders are one transaction; while lbTrans is True, L1 rolls
+                ' it back.
+                goFC.BeginTrans()
+                lbTrans = True
             Else
                 ' No bill was printed. The original is closed by giving it an OPDate, with its
-                ' totals and customer counts zeroed.
+                ' totals and customer counts zeroed. The close and the new orders are one
+                ' transaction, so a failure partway leaves the original open.
+                goFC.BeginTrans()
+                lbTrans = True
                 vSQL = "UPDATE ORDERH SET OrderAmt = 0, CustTotal = 0"
                 vSQL = vSQL & " , CustCount01 = 0, CustCount02 = 0, CustCount03 = 0, CustCount04 = 0 "
                 vSQL = vSQL & " , OPDate  = " & goFC.QuotDate(gOPDate)
@@ -596,6 +604,8 @@ GetNextNo:
                     GoTo L1
                 End If
             Next
+            goFC.CommitTrans()
+            lbTrans = False
             SaveOrder = False
             vMsg = _T("拆單完成", "")
             frmMsg.ShowMsg(vMsg, "", False)
@@ -605,6 +615,7 @@ GetNextNo:
         End If
 L1:
         On Error Resume Next
+        If lbTrans Then goFC.RollbackTrans()
         Return vOK
 L2:
         ErrorProc("fmSlipCheck_SaveOrder")
