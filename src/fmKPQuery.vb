@@ -727,8 +727,8 @@ ErrorHandler:
     vSQL = vSQL & "   ORDER BY RNo"
     vRs = goFC.ExecuteSet(vSQL)
 
-    ' A range with no matching rows counts as success. ErrorProc followed by Resume Next carries
-    ' on after a failing statement, so a failure partway through the loop can also end with True.
+    ' A range with no matching rows counts as success. A failure partway through the loop ends
+    ' the reprint with False.
     If vRs.EOF Then
       PrintKPortItem = True
       GoTo PrintEnd
@@ -829,7 +829,7 @@ PrintEnd:
 
 ErrorHandler:
     ErrorProc("fmKPQuery_PrintKPortItem")
-    Resume Next
+    Resume PrintEnd
   End Function
 
   Public Function PrintKPortItem_Label(ByVal pvRNoBegin, ByVal pvRNoEnd, ByVal pvKPort, ByVal pvPrinter, ByVal pvPrintType) As Boolean

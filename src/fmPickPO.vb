@@ -542,7 +542,7 @@ L0:
         Exit Sub
 L1:
         Call ErrorProc("cmdDelete_Click")
-        Resume Next
+        Resume L0
     End Sub
 
 
