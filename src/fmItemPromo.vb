@@ -400,9 +400,9 @@ ErrorHandler:
             Return fnDataCheck
         End If
 
-        ' A discount rate and a special price cannot both be entered. CheckItem relies on this: it
-        ' uses the special price whenever it is nonzero.
-        If Trim(txtDiscountRate.Text) <> "" AndAlso Trim(txtSpecialPrice.Text) <> "" Then
+        ' Exactly one of a discount rate and a special price is entered. CheckItem relies on this:
+        ' it uses the special price whenever it is nonzero, else the rate.
+        If (Trim(txtDiscountRate.Text) <> "") = (Trim(txtSpecialPrice.Text) <> "") Then
             vMsg = _T("促銷折扣和促銷單價只能選一個", "")
             frmMsg.ShowMsg(vMsg, "", False)
             Return fnDataCheck
