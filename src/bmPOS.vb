@@ -193,11 +193,15 @@ ErrorHandler:
             lsTable = loBlock.Key
             If FileExists(lsTmp) Then Kill(lsTmp)
             File.WriteAllText(FixPath(lsTmp), loBlock.Value.ToString, New UTF8Encoding(False))
+            ' The DELETE and the load are one transaction, so a table that fails to load keeps its rows.
+            goFC.BeginTrans()
             If pbAppend = False Then goFC.Execute("DELETE FROM " & lsTable)
             If goFC.LoadText(FixPath(lsTmp), lsTable, lnTotal, lnSkip, Nothing) = False Then
+                goFC.RollbackTrans()
                 WriteLog("LoadDDMenu:" & lsTable & " " & _T("載入失敗", ""))
                 lbOK = False
             Else
+                goFC.CommitTrans()
                 WriteLog("LoadDDMenu:" & lsTable & " " & (lnTotal - lnSkip) & "/" & lnTotal)
             End If
         Next
@@ -205,6 +209,7 @@ ErrorHandler:
         LoadDDMenu = lbOK
         Exit Function
 ErrorHandler:
+        goFC.RollbackTrans()
         ErrorProc("LoadDDMenu:" & psFile)
     End Function
 

@@ -69,6 +69,8 @@ Partial Public Class fmPromo
                 GoTo ErrorPoint
             End If
 
+            ' The delete and the load are one transaction, so a failed load keeps the old rows.
+            goFC.BeginTrans()
             lsMsg = _T("是否要清除促銷資料?", "")
             If frmSure.ShowMsg(lsMsg, "", True) = True Then
                 ' With no where clause this removes every PromoL2 row; answering no leaves the
@@ -81,9 +83,11 @@ Partial Public Class fmPromo
             End If
 
             If goFC.LoadText(lsPath, "PromoL2", lnTotal, lnSkip, Nothing) = False Then
+                goFC.RollbackTrans()
                 lsMsg = _T("促銷資料檔載入失敗", "")
                 frmMsg.ShowMsg(lsMsg, "", False)
             Else
+                goFC.CommitTrans()
                 ' Reports the success count as total minus skipped, e.g. 120 total with 5 skipped
                 ' shows 115.
                 lsMsg = _T("促銷資料檔載入成功", "") & vbCrLf & _T("總筆數", "") & ":" & lnTotal & vbCrLf _
@@ -96,6 +100,7 @@ ErrorPoint:
 
         ' Errors are ignored here so restoring the form cannot raise again.
         On Error Resume Next
+        goFC.RollbackTrans()
 
         Me.Enabled = True
         Me.Cursor = Cursors.Default
