@@ -180,10 +180,7 @@ Partial Public Class fmAP03
             .RefKPType = ""
 
             If .AddNew(goFC) = False Then
-                '==還原轉入==
-                ' RNo still holds the row added to the target above, as a failed insert does not set it.
-                goFC.ExecuteP("DELETE FROM ORDERI WHERE RNo = ?", .RNo)
-                goFC.ExecuteP("UPDATE ORDERH SET OrderAmt = OrderAmt - ?, UpdDate = ? WHERE OrderPID = ? AND OPDate IS NULL", lcPrice, Now, lsOrderPID)
+                ' The rollback at EventExit also takes back the row and amount added to the target.
                 lsMsg = _T("新增點單明細失敗")
                 frmMsg.ShowMsg(lsMsg, , False) : GoTo EventExit
             End If
